@@ -1,0 +1,5 @@
+''' <summary>
+''' This class has no members, so its instances carry no data.
+''' </summary>
+Public Class modelli
+End Class
