@@ -108,6 +108,21 @@ Public Class ProgramRun
         Thread.Sleep(500)
     End Sub
 
+    ' Types text into the control that has the keyboard focus.
+    Public Sub TypeText(text As String)
+        Xdo("type --delay 50 """ & text & """")
+        Thread.Sleep(300)
+    End Sub
+
+    ' A file of the repository, from its path there (stubs/OleDb/dream.sql).
+    Public Shared Function RepoFile(relativePath As String) As String
+        Dim root = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(root.FullName, relativePath))
+            root = root.Parent
+        Loop
+        Return Path.Combine(root.FullName, relativePath)
+    End Function
+
     Public Function WaitExit(Optional seconds As Integer = 60) As Boolean
         Return Proc.WaitForExit(seconds * 1000)
     End Function
