@@ -16,8 +16,8 @@ Public Class DreamWeb
         ' before any button is used.
         lbldatabaseDream.Text = GetPathFileDream("")
         ' Fwstrconn is the SQL Server connection every button handler passes on.
-        Fwstrconn = "Data Source=203.0.113.10; Initial Catalog=ZenreRel; User Id=sa; Password=YOUR_PASSWORD;"
-        VerificaConnessioneServer(Fwstrconn)
+        Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=ZenreRel; User Id=sa; Password=YOUR_PASSWORD;"
+        Module1.VerificaConnessioneServer(Fwstrconn)
 
     End Sub
 
@@ -148,7 +148,7 @@ Public Class DreamWeb
 
             ' A failed row only raises a modal message and the loop then goes on, so one box
             ' appears for each failing article.
-            If SelnoTo.FWScriviArticolo(StringaConnessione, "I", Codart, desart, UnMis, ALiva, cat_merce, codean, ragsta, note, Marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimocosto, ageart, ageart, ageart, Errore, Id_Codart) = False Then
+            If SelnoTo.FWScriviArticolo(StringaConnessione, "I", Codart, desart, UnMis, ALiva, cat_merce, codean, ragsta, note, Marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimocosto, ageart, ageart, ageart, Errore, Id_Codart, If(IsDBNull(MioDataRow("pezcon")), 0, MioDataRow("pezcon")), If(IsDBNull(MioDataRow("pezban")), 0, MioDataRow("pezban"))) = False Then
 
                 MsgBox("Errore Scrivendo = " & Codart)
 
@@ -244,7 +244,7 @@ Public Class DreamWeb
             lbldescrizione.Text = Descrizione
 
             lbldescrizione.Refresh()
-            If FWScriviTabellaCodDes(nometabellasql, Codice, Descrizione) = False Then
+            If FWScriviTabellaCodDes(nometabellasql, Codice, Descrizione, "", "", "") = False Then
 
                 MsgBox("Errore Scrivendo = " & Descrizione)
 
@@ -270,7 +270,7 @@ Public Class DreamWeb
             Descrizione = MioDataRow("descrizione").ToString
             lbldescrizione.Text = Descrizione
 
-            If FWScriviTabellaCodDes(nometabellasql, Codice, Descrizione) = False Then
+            If FWScriviTabellaCodDes(nometabellasql, Codice, Descrizione, "", "", "") = False Then
 
                 MsgBox("Errore Scrivendo = " & Descrizione)
 

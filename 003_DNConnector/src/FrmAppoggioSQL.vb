@@ -19,14 +19,14 @@ Public Class FrmAppoggioSQL
 
         drsqldbname = "SvilSelnoTo_Velrania"
         druser = "sa"
-        drsqlsvr = "203.0.113.10"
+        drsqlsvr = SqlServer
         drpwd = "YOUR_PASSWORD"
 
         Fwstrconn = "Data Source=" & drsqlsvr & "; Initial Catalog=" & drsqldbname & "; User Id=" & druser &
         "; Password=" & drpwd & ";"
-        lbldatabasedream.Text = SelnoTo.GetPathFileDream("")
+        lbldatabasedream.Text = GetPathFileDream("")
 
-        If VerificaConnessioneServer(Fwstrconn) Then
+        If Module1.VerificaConnessioneServer(Fwstrconn) Then
 
         Else
 

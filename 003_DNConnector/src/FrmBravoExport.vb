@@ -76,7 +76,7 @@ Public Class FrmBravoExport
 
         ' Only PF, SL and MP items are exported.
         sql = "Select * from Articoli where (Catmerce='PF' or Catmerce='SL' or catmerce='MP') order by codart"
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         ProgressBar2.Maximum = rs1.Rows.Count
         Dim UltimaCommessa As String = ""
         Dim ultimaRiga As Long = 0
@@ -248,7 +248,7 @@ Public Class FrmBravoExport
         ' below cannot fail.
         sql = "Select CodartF, [Codice Forn], [Codice per fornitore] as Codxforn, DescrizioneScontrino as desagg, DescrEstesa as desart, Codean, Descrizioneagg3 as Desagg3, FlagECR  from ArtForn WHERE [codice forn] LIKE '0104%'  order by [Codice Forn], codartf  "
 
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         ' This reuses ProgressBar2, so the bar restarts after the items export.
         ProgressBar2.Maximum = rs1.Rows.Count
         Dim UltimaCommessa As String = ""
@@ -347,7 +347,7 @@ Public Class FrmBravoExport
         ' These are text comparisons. Codice '01' itself is excluded, and '02' through '99' pass.
         ' Nome > '0' drops empty names.
         sql = "Select * from Operatori  where Nome>'0' and ( Codice>'01' and Codice<='99')  order by codice"
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         For Each riga As DataRow In rs1.Rows
             um = riga("Codice").ToString
             nome = riga("Nome").ToString
@@ -393,7 +393,7 @@ Public Class FrmBravoExport
         Dim c_operazione As String = ""
 
         sql = "Select * from Umisura where Descrizione>'0'  order by codice"
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         For Each riga As DataRow In rs1.Rows
             um = riga("codice").ToString
             Descrizione = riga("descrizione").ToString
@@ -431,7 +431,7 @@ Public Class FrmBravoExport
         Dim conteggio As Long = 0
         Dim c_operazione As String = ""
         sql = "Select * from Vettori where Ragionesoc>'0'  order by codice"
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         Dim tot As Long
         tot = rs1.Rows.Count
         ProgressBar7.Maximum = tot
@@ -475,7 +475,7 @@ Public Class FrmBravoExport
         Dim c_operazione As String = ""
 
         sql = "Select * from [Categorie Merceologiche] where Descrizione>'0'  order by codice"
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         For Each riga As DataRow In rs1.Rows
             codice = riga("codice").ToString
             descrizione = riga("descrizione").ToString
@@ -525,7 +525,7 @@ Public Class FrmBravoExport
 
         sql = "Select * from piacon where ragsoc>'0'  and flag='B' order by ragsoc"
 
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         Dim Tot As Long = rs1.Rows.Count
         ProgressBar1.Maximum = Tot
         Dim conteggio = 0
@@ -602,7 +602,7 @@ Public Class FrmBravoExport
         Dim c_codfor As Long = 0
         sql = "Select * from Destinazioni WHERE [conto]>'0'   order by [Conto] "
         Dim conteggio As Integer
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         ProgressBar9.Maximum = rs1.Rows.Count
         conteggio = 0
         Dim IdErpItemcategory As Integer = 0
@@ -691,7 +691,7 @@ Public Class FrmBravoExport
         Sql = "Select Anndoc, datdoc, tipdoc , numdoc, codcf , ragsoc, rifdoc,  Rifdoc  from tabfat01 " + v_Condizione + " order by Rifdoc"
 
         Dim ConteggioRecord As Long = 0
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, Sql)
+        rs1 = LeggiTabellaAccess(nomedb, Sql)
         Dim Tot As Long
         Tot = rs1.Rows.Count
         ProgressBar3.Maximum = Tot
@@ -756,7 +756,7 @@ Public Class FrmBravoExport
         & v_Condizione + " order by numrig"
 
         Dim qtatemp As Single = 0
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, Sql)
+        rs1 = LeggiTabellaAccess(nomedb, Sql)
         ProgressBar4.Maximum = rs1.Rows.Count
         For Each riga As DataRow In rs1.Rows
             ConteggioRecord = ConteggioRecord + 1
@@ -818,7 +818,7 @@ Public Class FrmBravoExport
         Dim c_operazione As String = ""
         Dim conteggio As Long = 0
         sql = "Select * from [AspBeni] where Descrizione>'0'  order by codice"
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, sql)
+        rs1 = LeggiTabellaAccess(nomedb, sql)
         Dim Tot As Long = rs1.Rows.Count
         ProgressBar8.Maximum = Tot
 
@@ -852,10 +852,10 @@ Public Class FrmBravoExport
         ' This date becomes DataLimite for both order exports, so orders dated up to today are
         ' transferred.
         lblDATASYS.Text = Date.Now.ToShortDateString
-        lbldreamdatabase.Text = SelnoTo.GetPathFileDream("")
-        dichiarazioni.Fwstrconn = SelnoTo.GetPathFileDream("c:\dream2000\bravo.ini")
+        lbldreamdatabase.Text = GetPathFileDream("")
+        dichiarazioni.Fwstrconn = GetPathFileDream("c:\dream2000\bravo.ini")
         lblbravostrconn.Text = dichiarazioni.Fwstrconn
-        VerificaConnessioneServer(dichiarazioni.Fwstrconn)
+        Module1.VerificaConnessioneServer(dichiarazioni.Fwstrconn)
         ' Runs on every load, so the CREATE TABLE and ALTER TABLE statements are issued each time
         ' the form opens.
         CreaTabelle()
@@ -894,7 +894,7 @@ Public Class FrmBravoExport
 
         Dim c_primaVolta As Boolean = True
 
-        rs1 = SelnoTo.LeggiTabellaAccess(nomedb, Sql)
+        rs1 = LeggiTabellaAccess(nomedb, Sql)
 
         ProgressBar5.Maximum = rs1.Rows.Count
         For Each riga As DataRow In rs1.Rows

@@ -21,7 +21,7 @@ Public Class FrmDreamWEB_Ricevi
         ' RiceviArtforn below always inserts and never checks for an existing row, so local
         ' Artforn rows are cleared first. Jet's * wildcard keeps only rows whose codconto starts
         ' with 0104.
-        ACCESSEseguiQuery("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>;", "Delete * from Artforn where codconto not like '0104*'")
+        SelnoTo.ACCESSEseguiQuery("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>;", "Delete * from Artforn where codconto not like '0104*'")
         RiceviArtforn("c:\dream2000\DRWEB_artforn.csv", PbarArtforn)
         ' ExportaMOMA reads the deposit from lbldep.Text, so it has to be set before the export
         ' call further down.
@@ -111,8 +111,8 @@ Public Class FrmDreamWEB_Ricevi
 
         ' Every download reads this connection string, so it must be set before the Importa button
         ' is used.
-        dichiarazioni.Fwstrconn = "Data Source=203.0.113.10; Initial Catalog=ZenreRel; User Id=" & druser & "; Password=" & drpwd & ";"
-        VerificaConnessioneServer(dichiarazioni.Fwstrconn)
+        dichiarazioni.Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=ZenreRel; User Id=" & druser & "; Password=" & drpwd & ";"
+        Module1.VerificaConnessioneServer(dichiarazioni.Fwstrconn)
     End Sub
 
     Private Sub RiceviCoddes(tabella As String, filecsv As String, pbar As ProgressBar)
@@ -151,7 +151,7 @@ Public Class FrmDreamWEB_Ricevi
             ' False truncates the file. It is opened before the query, so a failed query leaves
             ' the CSV empty.
             fileWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
-            tabSQL = EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
+            tabSQL = Module1.EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
             Totale = tabSQL.Rows.Count
             pbar.Minimum = 0
             pbar.Maximum = Totale
@@ -287,7 +287,7 @@ Public Class FrmDreamWEB_Ricevi
             Dim fileWriter As StreamWriter
             fileWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
 
-            tabSQL = EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
+            tabSQL = Module1.EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
             totEstratto = tabSQL.Rows.Count
             pbar.Minimum = 0
             pbar.Maximum = totEstratto
@@ -391,7 +391,7 @@ Public Class FrmDreamWEB_Ricevi
         Try
             Dim fileWriter As StreamWriter
             fileWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
-            tabSQL = EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
+            tabSQL = Module1.EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
             totEstratto = tabSQL.Rows.Count
             pbar.Minimum = 0
             pbar.Maximum = totEstratto

@@ -43,11 +43,11 @@ Public Class FrmRistoWeb
 
         Me.Refresh()
         ' Built only after the check above, so name, user and password are all non-empty.
-        Fwstrconn = "Data Source=203.0.113.10; Initial Catalog=" & drSQLdbName & "; User Id=" & drUser & "; Password=" & dRPwd & ";"
+        Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=" & drSQLdbName & "; User Id=" & drUser & "; Password=" & dRPwd & ";"
         lbldep.Text = drdeposito.ToString
         Label3.Text = drSQLdbName.ToString
         Me.Cursor = Cursors.WaitCursor
-        VerificaConnessioneServer(Fwstrconn)
+        Module1.VerificaConnessioneServer(Fwstrconn)
         LeggiParametriDream(lbldatabaseDream.Text)
         Me.Refresh()
         ' DataLimite needs at least 10 characters or Substring throws; a 19-character value keeps

@@ -19,7 +19,7 @@ Public Class FrmZalridex
 
     Private Sub FrmZalridex_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' On a failed server check, End terminates the application before the form shows.
-        If VerificaConnessioneServer(ZalridexConn) = True Then
+        If Module1.VerificaConnessioneServer(ZalridexConn) = True Then
             Me.lbldreamdatabase.Text = GetPathFileDream("")
             Fwstrconn = ZalridexConn
             Me.lblbravostrconn.Text = Fwstrconn

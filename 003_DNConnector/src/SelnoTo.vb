@@ -673,38 +673,6 @@ UscitaImmediata:
     End Function
 
     ''' <summary>
-    ''' Returns only the first line of the file, or "" when the file is empty. An empty argument
-    ''' selects the default path. A missing file throws to the caller. The loop never runs more than
-    ''' once.
-    ''' </summary>
-    Public Function GetPathFileDream(fileini As String) As String
-        If Len(fileini) = 0 Then fileini = "c:\dream_loc\user.txt"
-        Dim myres As String = ""
-        Dim r As StreamReader = New StreamReader(fileini)
-
-
-        Dim line As String
-        Dim MyCollection As New ArrayList
-
-        line = ""
-
-        Do
-            line = r.ReadLine()
-            If line Is Nothing Then
-
-                Exit Do
-            End If
-            myres = line
-            Exit Do
-        Loop
-
-        r.Close()
-
-        Return myres
-
-    End Function
-
-    ''' <summary>
     ''' Inserts one article through its own connection and always logs the outcome. Failures set
     ''' dichiarazioni.Verificatierrori and return False. A failure to open the connection throws to
     ''' the caller after Dispose.
@@ -762,12 +730,12 @@ UscitaImmediata:
                 ' same day-first or month-first.
                 If Len(dataultcar) = 0 Then dataultcar = "01/01/1900"
                 scmd.Parameters.Add("@dataultcar", SqlDbType.Date).Value = dataultcar
-                ' Only datainsvar goes through dichiarazioni.ConvertidatainformatoUSA. Its empty
+                ' Only datainsvar goes through common.ConvertidatainformatoUSA. Its empty
                 ' placeholder is written year first, so it does not depend on day and month order.
                 If Len(datainsvar) = 0 Then
                     dateconvertite = "1900/01/01"
                 Else
-                    dateconvertite = dichiarazioni.ConvertidatainformatoUSA(datainsvar)
+                    dateconvertite = common.ConvertidatainformatoUSA(datainsvar)
                 End If
 
                 scmd.Parameters.Add("@Datainsvar", SqlDbType.Date).Value = dateconvertite
@@ -1210,126 +1178,6 @@ UscitaImmediata:
 
     End Function
 
-    Public Function LeggiTabellaAccess(nomedb As String, strsql As String) As DataTable
-        Dim ds = New DataSet()
-        Dim cs As String
-        Dim con As System.Data.OleDb.OleDbConnection
-        Dim da As OleDb.OleDbDataAdapter
-
-        ' The Jet 4.0 OLE DB provider is only available to 32-bit processes, so the host must run
-        ' as 32-bit. Open is outside the Try, so a missing or locked database file throws to the
-        ' caller.
-        cs = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & nomedb & "; Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
-        con = New System.Data.OleDb.OleDbConnection(cs)
-        con.Open()
-        da = New OleDb.OleDbDataAdapter(strsql, con)
-        ' On a failed Fill the user sees a message and the function returns Nothing. Callers that
-        ' loop over Rows without checking will then throw.
-        Try
-            da.Fill(ds)
-            Return ds.Tables(0)
-
-
-        Catch ex As Exception
-            MessageBox.Show("Impossibile aprire dB  " & nomedb)
-            Return Nothing
-        Finally
-            con.Close()
-
-        End Try
-    End Function
-
-    Sub LeggiParametriDream(accdb As Object)
-
-
-        Dim mydatatable As DataTable
-        Dim strsql = "Select top 1 mastrocli,mastrofor from PARAMETRI "
-
-
-        mydatatable = LeggiTabellaAccess(accdb, strsql)
-
-        ' Only the first row is read. If PARAMETRI is empty, mastrocli and MastroFor keep whatever
-        ' values they already had. A failed read returns Nothing, and the loop then throws to the
-        ' caller.
-        For Each myrecord As DataRow In mydatatable.Rows
-
-            If IsDBNull(myrecord.Item("MASTROCLI")) = False Then
-                dichiarazioni.mastrocli = myrecord.Item("MASTROCLI")
-
-            Else
-                dichiarazioni.mastrocli = ""
-            End If
-
-            If IsDBNull(myrecord.Item("MASTROFOR")) = False Then
-                dichiarazioni.MastroFor = myrecord.Item("MASTROFOR")
-            Else
-                dichiarazioni.MastroFor = ""
-            End If
-
-        Next
-
-
-    End Sub
-    Public Sub LeggiCredenzialiDRWEB(accdb As Object)
-
-
-        Dim mydatatable As DataTable
-        ' Through OLE DB, Jet uses ANSI wildcards, so % matches any run of characters and _
-        ' matches any single one. Only the exact command names tested below are kept. Every other
-        ' matching row is ignored.
-        Dim strsql As String = "Select comando,parametro from configurazione  where comando like 'DRWEB_%' "
-
-
-        mydatatable = LeggiTabellaAccess(accdb, strsql)
-
-        ' When a command appears on more than one row, the last row read wins. Commands that are
-        ' absent leave their global at its previous value.
-        For Each myrecord As DataRow In mydatatable.Rows
-            If myrecord.Item("comando").ToString = "DRWEB_USER" Then
-                If IsDBNull(myrecord.Item("parametro")) = False Then
-                    dichiarazioni.druser = myrecord.Item("parametro")
-
-                Else
-                    dichiarazioni.druser = ""
-                End If
-            ElseIf myrecord.Item("comando") = "DRWEB_PWD" Then
-                If IsDBNull(myrecord.Item("parametro")) = False Then
-                    dichiarazioni.drpwd = myrecord.Item("parametro")
-
-                Else
-                    dichiarazioni.drpwd = ""
-                End If
-            ElseIf myrecord.Item("comando") = "DRWEB_ACTION" Then
-                If IsDBNull(myrecord.Item("parametro")) = False Then
-                    dichiarazioni.draction = myrecord.Item("parametro")
-
-                Else
-                    dichiarazioni.draction = ""
-                End If
-            ElseIf myrecord.Item("comando") = "DRWEB_DEPOSITO" Then
-                If IsDBNull(myrecord.Item("parametro")) = False Then
-                    ' The deposit and the database name are stored in upper case. The user,
-                    ' password and action are kept exactly as read.
-                    dichiarazioni.drdeposito = UCase(myrecord.Item("parametro"))
-
-                Else
-                    dichiarazioni.drdeposito = ""
-                End If
-            ElseIf myrecord.Item("comando") = "DRWEB_DB" Then
-                If IsDBNull(myrecord.Item("parametro")) = False Then
-                    dichiarazioni.drsqldbname = UCase(myrecord.Item("parametro"))
-
-                Else
-                    dichiarazioni.drsqldbname = ""
-                End If
-            Else
-                'nulla
-            End If
-
-        Next
-
-
-    End Sub
     ''' <summary>
     ''' An empty Modo means insert. Any value other than "I" updates the row whose Codice matches.
     ''' NomeTabella is concatenated into the statement.
@@ -1880,7 +1728,7 @@ UscitaImmediata:
             Try
                 objWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
 
-                dt = EstraiDatiTabella(dichiarazioni.Fwstrconn, mystring)
+                dt = Module1.EstraiDatiTabella(dichiarazioni.Fwstrconn, mystring)
                 totalerec = dt.Rows.Count
 
                 ' Maximum is set to the row count before the loop, so Value = indice stays in

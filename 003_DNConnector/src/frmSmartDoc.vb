@@ -12,7 +12,7 @@ Public Class frmSmartDoc
     Private Sub Form4_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' The Access database path shown here is read back from this label by ImportaArticoli, so
         ' it must be set before any import.
-        lbldatabasedream.Text = SelnoTo.GetPathFileDream("")
+        lbldatabasedream.Text = GetPathFileDream("")
         ' If the document server cannot be reached, the application ends before any table is
         ' cleared or imported.
         If Not Module1.VerificaConnessioneServer(dichiarazioni.SDoc_Conn) Then
@@ -45,7 +45,7 @@ Public Class frmSmartDoc
         ' The LEFT JOIN keeps products with no matching supplier; their ragsoc is null. Only rows
         ' whose code compares above '0' as text and whose EAN code is longer than 5 characters are
         ' read, in code order.
-        articoli = SelnoTo.LeggiTabellaAccess(Me.lbldatabasedream.Text, "SELECT ARTICOLI.*, piacon.Ragsoc as ragsoc  FROM ARTICOLI LEFT JOIN piacon ON ARTICOLI.CodULTF = piacon.RIFCONTO where codart > '0' and len(Codean)>5  order by codart")
+        articoli = LeggiTabellaAccess(Me.lbldatabasedream.Text, "SELECT ARTICOLI.*, piacon.Ragsoc as ragsoc  FROM ARTICOLI LEFT JOIN piacon ON ARTICOLI.CodULTF = piacon.RIFCONTO where codart > '0' and len(Codean)>5  order by codart")
         For Each row As Data.DataRow In articoli.Rows()
             Dim codart As String = row("codart").ToString
             Dim desart As String = row("desart").ToString

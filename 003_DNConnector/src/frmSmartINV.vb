@@ -36,11 +36,11 @@ Public Class frmSmartINV
         Dim sql As String
         Dim tabellaSdoc As DataTable
         sql = ""
-        If VerificaConnessioneServer(SDoc_Conn) Then
+        If Module1.VerificaConnessioneServer(SDoc_Conn) Then
             ' DISTINCT applies to the CHIAVE and DATA pair despite the parentheses, so a key
             ' stored with two dates is listed twice.
             sql = "Select distinct(CHIAVE) , DATA  from Letture where chiave like 'INV%' order by chiave desc"
-            tabellaSdoc = EstraiDatiTabella(SDoc_Conn, sql)
+            tabellaSdoc = Module1.EstraiDatiTabella(SDoc_Conn, sql)
             dbgrid1.DataSource = tabellaSdoc
         End If
         ' Requires at least one reading; an empty list throws.
@@ -51,9 +51,9 @@ Public Class frmSmartINV
         Dim sql As String
         Dim tabellaSdoc As DataTable
         sql = ""
-        If VerificaConnessioneServer(SDoc_Conn) Then
+        If Module1.VerificaConnessioneServer(SDoc_Conn) Then
             sql = "Select codean,desart,Qta,codart from Letture where chiave ='" & Replace(CStr(chiave), "'", "''") & "' order by rigo"
-            tabellaSdoc = EstraiDatiTabella(SDoc_Conn, sql)
+            tabellaSdoc = Module1.EstraiDatiTabella(SDoc_Conn, sql)
             DbGrid2.DataSource = tabellaSdoc
         End If
     End Sub

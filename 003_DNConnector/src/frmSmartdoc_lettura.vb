@@ -40,11 +40,11 @@ Public Class frmSmartdoc_lettura
         Dim strSql As String = ""
         Dim ds As DataTable
 
-        If VerificaConnessioneServer(SDoc_Conn) Then
+        If Module1.VerificaConnessioneServer(SDoc_Conn) Then
 
 
             strSql = "Select CHIAVE, Data , time from Letture where rigo=0 order by chiave desc"
-            ds = EstraiDatiTabella(SDoc_Conn, strSql)
+            ds = Module1.EstraiDatiTabella(SDoc_Conn, strSql)
             dbgrid1.DataSource = ds
 
         End If
@@ -60,10 +60,10 @@ Public Class frmSmartdoc_lettura
         Dim strSql As String = ""
         Dim ds As DataTable
 
-        If VerificaConnessioneServer(SDoc_Conn) Then
+        If Module1.VerificaConnessioneServer(SDoc_Conn) Then
 
             strSql = "Select codart,desart,Qta from Letture where chiave ='" & Replace(CStr(chiave), "'", "''") & "' order by rigo"
-            ds = EstraiDatiTabella(SDoc_Conn, strSql)
+            ds = Module1.EstraiDatiTabella(SDoc_Conn, strSql)
             DbGrid2.DataSource = ds
 
         End If

@@ -26,9 +26,9 @@ Public Class frmStart
         ' Cleared first so only SELNOTO_AUTO, SELNOTO_PARTITE and the web-sync path leave a
         ' value here.
         parametro = ""
-        ' UCase makes the keyword case-insensitive. The whole command line must equal a keyword,
-        ' so extra text or spaces fall through to Case Else.
-        Select Case UCase(comando)
+        ' UCase makes the keyword case-insensitive. The command line up to any "=" must equal a
+        ' keyword, so extra text or spaces fall through to Case Else.
+        Select Case UCase(Split(comando, "=")(0))
             Case "SELNOTO_S"
                 ' After the dialog closes, Load returns and the start form stays open with its
                 ' buttons.
@@ -58,7 +58,7 @@ Public Class frmStart
                 frmSmartINV.ShowDialog()
                 Exit Sub
             Case "SELNOTO_L"
-                frmDRNet_lettura.ShowDialog()
+                frmSmartdoc_lettura.ShowDialog()
                 Exit Sub
             Case "SMARTDOC_D"
                 If comando.Substring(0, Len("SMARTDOC_D")) = "SMARTDOC_D" Then
@@ -111,10 +111,10 @@ Public Class frmStart
         ' Unlike the command keyword, the action is matched case-sensitively.
         Select Case draction
             Case "UPDATE"
-                FRMDreamWeb.ShowDialog()
+                DreamWeb.ShowDialog()
                 Exit Sub
             Case "AUTOUPDATE"
-                FRMDreamWeb.ShowDialog()
+                DreamWeb.ShowDialog()
                 Exit Sub
             Case "RICEVI"
                 FrmDreamWEB_Ricevi.ShowDialog()
@@ -133,7 +133,7 @@ Public Class frmStart
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
-        FRMDreamWeb.ShowDialog()
+        DreamWeb.ShowDialog()
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click

@@ -32,15 +32,15 @@ Public Class frmSelnoto
         r = InStr(lbldatabasedream.Text.ToUpper, "GARLERIX.AZ")
         If r > 0 Then
             MsgBox("GARLERIX")
-            dichiarazioni.Fwstrconn = "Data Source=203.0.113.10; Initial Catalog=GARLERIX_SelnoTo; User Id=sa; Password=<password>;"
+            dichiarazioni.Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=GARLERIX_SelnoTo; User Id=sa; Password=<password>;"
             dichiarazioni.selnoto_paraaz = "GARLERIX"
-            dichiarazioni.mastrocli = "0104"
+            common.mastrocli = "0104"
         End If
         r = InStr(lbldatabasedream.Text.ToUpper, "CYBENIA")
         If r > 0 Then
 
             dichiarazioni.selnoto_paraaz = "CYBENIA"
-            dichiarazioni.Fwstrconn = "Data Source=203.0.113.10; Initial Catalog=CYBENIA_SelnoTo; User Id=sa; Password=<password>;"
+            dichiarazioni.Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=CYBENIA_SelnoTo; User Id=sa; Password=<password>;"
             mastrocli = "0104"
             ' The supplier codes button is enabled only for CYBENIA. This matches the AUTO run,
             ' which sends artforn only for that database.
@@ -49,9 +49,9 @@ Public Class frmSelnoto
         r = InStr(lbldatabasedream.Text.ToUpper, "AMARETTI")
         If r > 0 Then
             dichiarazioni.selnoto_paraaz = "AMARETTI"
-            dichiarazioni.Fwstrconn = "Data Source=203.0.113.10; Initial Catalog=AMARETTI_SelnoTo; User Id=sa; Password=<password>;"
+            dichiarazioni.Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=AMARETTI_SelnoTo; User Id=sa; Password=<password>;"
 
-            dichiarazioni.mastrocli = "0104"
+            common.mastrocli = "0104"
 
         End If
         r = InStr(lbldatabasedream.Text.ToUpper, "QUADAVEX.AZ")
@@ -66,7 +66,7 @@ Public Class frmSelnoto
         End If
 
 
-        VerificaConnessioneServer(dichiarazioni.Fwstrconn)
+        Module1.VerificaConnessioneServer(dichiarazioni.Fwstrconn)
         lblparametro.Refresh()
         Call LogWrite(dichiarazioni.Nomefilelog, Format(Now, "HH:mm:ss") & " - Inizio esecuzione - parametro= " & lblparametro.Text)
         ' AUTO sends everything in this order: customers, articles and photos, lookup tables,
@@ -78,7 +78,7 @@ Public Class frmSelnoto
             Me.Refresh()
             Me.Show()
             Call LogWrite(dichiarazioni.Nomefilelog, Format(Now, "HH:mm:ss") & " Pulizia tabella clienti")
-            FWEseguiQuerySql(dichiarazioni.Fwstrconn, "Delete from piacon where mastro='" & dichiarazioni.mastrocli & "'")
+            FWEseguiQuerySql(dichiarazioni.Fwstrconn, "Delete from piacon where mastro='" & common.mastrocli & "'")
             Call LogWrite(dichiarazioni.Nomefilelog, Format(Now, "HH:mm:ss") & " Inizio scrittura clienti")
 
             ImportaClienti(Fwstrconn)
@@ -139,7 +139,7 @@ Public Class frmSelnoto
     End Sub
 
     Private Sub cmdClienti_Click(sender As Object, e As EventArgs) Handles cmdClienti.Click
-        Call FWEseguiQuerySql(dichiarazioni.Fwstrconn, "Delete from piacon where mastro='" & dichiarazioni.mastrocli & "'")
+        Call FWEseguiQuerySql(dichiarazioni.Fwstrconn, "Delete from piacon where mastro='" & common.mastrocli & "'")
         Call ImportaClienti(dichiarazioni.Fwstrconn)
 
     End Sub
@@ -198,7 +198,7 @@ Public Class frmSelnoto
 
         Dim dtCliFor As DataTable
         ' Rows with no company name, or one sorting below "0", are not read.
-        Dim sqlcliente = "Select * from piacon where ragsoc > '0' and  mastro='" & dichiarazioni.mastrocli & "' order by Ragsoc"
+        Dim sqlcliente = "Select * from piacon where ragsoc > '0' and  mastro='" & common.mastrocli & "' order by Ragsoc"
         ' CYBENIA and GARLERIX both send Cybenia_ApplicationID. Every other company sends an
         ' empty ApplicationID.
         If InStr(lbldatabasedream.Text.ToUpper, "CYBENIA") <> 0 Then
@@ -212,7 +212,7 @@ Public Class frmSelnoto
         End If
 
 
-        dtCliFor = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, sqlcliente)
+        dtCliFor = LeggiTabellaAccess(lbldatabasedream.Text, sqlcliente)
         lblragsoc.Text = "Inizio import clienti..."
         Using conn As New SqlConnection
             conn.ConnectionString = StringaConnessione
@@ -367,7 +367,7 @@ Public Class frmSelnoto
                      "ultimocosto,pezcon,pezban,DataInsVar" &
                      " from articoli where codart > '0' And Flg_Disattivato=False  order by codart"
         Dim dtart As DataTable
-        dtart = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, sqlarticoli)
+        dtart = LeggiTabellaAccess(lbldatabasedream.Text, sqlarticoli)
         Call LogWrite(dichiarazioni.Nomefilelog, Format(Now, "HH:mm:ss") & " Lettura tabella articoli Rec. = " & dtart.Rows.Count)
 
         For Each dr As DataRow In dtart.Rows
@@ -497,7 +497,7 @@ Public Class frmSelnoto
 
         Dim dtage As DataTable
         ' Only agents with a user name and a non-empty password are read.
-        dtage = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, "Select * from Agenti where UserName> '0' And Password>''")
+        dtage = LeggiTabellaAccess(lbldatabasedream.Text, "Select * from Agenti where UserName> '0' And Password>''")
 
         For Each dr As DataRow In dtage.Rows
             CodAge = dr("codage").ToString
@@ -546,7 +546,7 @@ Public Class frmSelnoto
             conn.Open()
 
             Dim dtimmagine As DataTable
-            dtimmagine = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, "Select codart, desart from articoli where codart > '0' And Flg_Disattivato=False order by codart")
+            dtimmagine = LeggiTabellaAccess(lbldatabasedream.Text, "Select codart, desart from articoli where codart > '0' And Flg_Disattivato=False order by codart")
             For Each dr As DataRow In dtimmagine.Rows
                 codart = dr("codart").ToString
                 descrizione = "Foto Articolo : " & codart
@@ -617,10 +617,10 @@ Public Class frmSelnoto
         ' For a GLASSCO database, Aspbeni rows are filtered on codice above 'A' rather than on
         ' descrizione.
         If nometabella.ToUpper = "ASPBENI" And InStr(lbldatabasedream.Text.ToUpper, "GLASSCO") > 0 Then
-            dtPagamenti = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, "Select codice,descrizione  from " & nometabella & " where codice > 'A'  order by descrizione")
+            dtPagamenti = LeggiTabellaAccess(lbldatabasedream.Text, "Select codice,descrizione  from " & nometabella & " where codice > 'A'  order by descrizione")
         Else
 
-            dtPagamenti = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, "Select codice,descrizione  from " & nometabella & " where descrizione > '0'  order by descrizione")
+            dtPagamenti = LeggiTabellaAccess(lbldatabasedream.Text, "Select codice,descrizione  from " & nometabella & " where descrizione > '0'  order by descrizione")
         End If
 
 
@@ -673,7 +673,7 @@ Public Class frmSelnoto
         End If
 
         Dim dtPagamenti As DataTable
-        dtPagamenti = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, "Select codice,descrizione  from ASPBENI where descrizione > '0' and codice=>'A'  order by descrizione")
+        dtPagamenti = LeggiTabellaAccess(lbldatabasedream.Text, "Select codice,descrizione  from ASPBENI where descrizione > '0' and codice=>'A'  order by descrizione")
 
 
         Dim codice As String
@@ -734,7 +734,7 @@ Public Class frmSelnoto
         Dim codicefor As String
 
         ' Only suppliers whose code starts with "0104" are read.
-        dtAForniture = SelnoTo.LeggiTabellaAccess(lbldatabasedream.Text, "Select codartf, [Codice forn] , [Sconto 1], [Sconto 2],[Sconto3], [Ultimo prezzo],[Ultimo prezzolis], [Codice per fornitore] from artforn where codartf > '0'  And [Codice Forn] Like '0104%'  order by codartf")
+        dtAForniture = LeggiTabellaAccess(lbldatabasedream.Text, "Select codartf, [Codice forn] , [Sconto 1], [Sconto 2],[Sconto3], [Ultimo prezzo],[Ultimo prezzolis], [Codice per fornitore] from artforn where codartf > '0'  And [Codice Forn] Like '0104%'  order by codartf")
 
 
         For Each dr As DataRow In dtAForniture.Rows
