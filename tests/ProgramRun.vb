@@ -50,6 +50,8 @@ Public Class ProgramRun
     Public Sub Start(Optional args As String = "")
         Dim psi As New ProcessStartInfo("mono", """" & exePath & """ " & args)
         psi.WorkingDirectory = WorkDir
+        ' The programs were written for an Italian system: dates day first.
+        psi.EnvironmentVariables("LANG") = "it_IT.UTF-8"
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         psi.RedirectStandardError = True
