@@ -90,7 +90,7 @@ Module SelnoTo
                 scmd.Parameters.Add("@username", SqlDbType.NVarChar).Value = Username
                 scmd.Parameters.Add("@passw", SqlDbType.NVarChar).Value = passw
                 scmd.Parameters.Add("@Codiceinpantawin", SqlDbType.NVarChar).Value = CodiceinPantawin
-                scmd.Parameters.Add("@ApplicationID", SqlDbType.NVarChar).Value = ""
+                scmd.Parameters.Add("@ApplicationID", SqlDbType.NVarChar).Value = MyAppID
 
                 scmd.ExecuteNonQuery()
 
@@ -1824,6 +1824,7 @@ UscitaImmediata:
                 For indice = 0 To mydatatable.Rows.Count - 1
                     Dim mycontatto As New partite
                     mycontatto.annpar = mydatatable.Rows(indice).Item("Annpar")
+                    mycontatto.anno = mydatatable.Rows(indice).Item("Annpar")
                     mycontatto.PrgPar = mydatatable.Rows(indice).Item("Prgpar")
                     mycontatto.codconto = mydatatable.Rows(indice).Item("Codconto")
                     mycontatto.datdoc = mydatatable.Rows(indice).Item("datadoc")

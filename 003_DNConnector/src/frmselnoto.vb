@@ -57,8 +57,8 @@ Public Class frmSelnoto
         r = InStr(lbldatabasedream.Text.ToUpper, "QUADAVEX.AZ")
         If r > 0 Then
             dichiarazioni.selnoto_paraaz = "QUADAVEX"
-
-
+            dichiarazioni.Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=QUADAVEX_SelnoTo; User Id=sa; Password=<password>;"
+            common.mastrocli = "0104"
         End If
         If dichiarazioni.selnoto_paraaz.Length = 0 Then
             MsgBox(lbldatabasedream.Text & "Non è un azienda configurata per scrivere in selnoto !")

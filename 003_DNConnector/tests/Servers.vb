@@ -32,9 +32,9 @@ Public Class SqlStandIn
         Return New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory).Parent.Name
     End Function
 
-    ' Creates a database from its schema script, stubs/SqlServer/schema/<catalog>.sql.
-    Public Sub CreateDatabase(catalog As String)
-        Dim psi = Dotnet("--run " & catalog & " """ & ProgramRun.RepoFile("stubs/SqlServer/schema/" & catalog & ".sql") & """ """ & Folder & """")
+    ' Creates a database from its schema script, stubs/SqlServer/schema/<script, or catalog>.sql.
+    Public Sub CreateDatabase(catalog As String, Optional script As String = Nothing)
+        Dim psi = Dotnet("--run " & catalog & " """ & ProgramRun.RepoFile("stubs/SqlServer/schema/" & If(script, catalog) & ".sql") & """ """ & Folder & """")
         Using p = Process.Start(psi)
             p.WaitForExit()
             If p.ExitCode <> 0 Then Throw New InvalidOperationException("schema " & catalog)

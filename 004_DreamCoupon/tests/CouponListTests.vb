@@ -14,7 +14,7 @@ Public Class CouponListTests
             Dim day = Function(d As Date) "'" & d.ToString("yyyy-MM-dd HH:mm:ss") & "'"
             ' Inserted out of order: D'Angelo's coupon expires today, Rossi's in 2099 and yesterday.
             Sqlite(Path.Combine(run.WorkDir, "coupon.az"), File.ReadAllText(ProgramRun.RepoFile("stubs/OleDb/dream.sql")) &
-                "INSERT INTO piacon VALUES ('C01', 'Rossi Mario', 'Via Roma 1', 'Bari'), ('C02', 'D''Angelo Anna', 'Via Po 2', 'Reggio nell''Emilia');" &
+                "INSERT INTO piacon (RIFCONTO, Ragsoc, Indirizzo, Citta) VALUES ('C01', 'Rossi Mario', 'Via Roma 1', 'Bari'), ('C02', 'D''Angelo Anna', 'Via Po 2', 'Reggio nell''Emilia');" &
                 "INSERT INTO Coupon (Data, CodCliente, DataScadenza, Status) VALUES " &
                 $"({day(#1/10/2025#)}, 'C02', {day(Date.Today)}, 'A'), ({day(#1/10/2025#)}, 'C01', {day(#1/1/2099#)}, 'A'), " &
                 $"({day(#1/10/2025#)}, 'C01', {day(Date.Today.AddDays(-1))}, 'A');")
