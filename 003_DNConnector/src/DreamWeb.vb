@@ -15,6 +15,8 @@ Public Class DreamWeb
         ' Every import reads its Access file path from this label's text, so it must be filled
         ' before any button is used.
         lbldatabaseDream.Text = GetPathFileDream("")
+        ' FWScriviArticolo logs every article it writes into this file.
+        Nomefilelog = "c:\dream2000\DrConn_" & DateTime.Now.ToString("ddMMyyyyHHmmss") & ".log"
         ' Fwstrconn is the SQL Server connection every button handler passes on.
         Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=ZenreRel; User Id=sa; Password=YOUR_PASSWORD;"
         Module1.VerificaConnessioneServer(Fwstrconn)

@@ -19,9 +19,8 @@ Public Class FrmDreamWEB_Ricevi
 
         RiceviArticoli("c:\dream2000\DRWEB_articoli.csv", PbarARticoli)
         ' RiceviArtforn below always inserts and never checks for an existing row, so local
-        ' Artforn rows are cleared first. Jet's * wildcard keeps only rows whose codconto starts
-        ' with 0104.
-        SelnoTo.ACCESSEseguiQuery("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>;", "Delete * from Artforn where codconto not like '0104*'")
+        ' Artforn rows are cleared first. The supplier code (codconto) is kept in [Codice Forn].
+        SelnoTo.ACCESSEseguiQuery(lbldatabaseDream.Text, "Delete * from Artforn where [Codice Forn] not like '0104*'")
         RiceviArtforn("c:\dream2000\DRWEB_artforn.csv", PbarArtforn)
         ' ExportaMOMA reads the deposit from lbldep.Text, so it has to be set before the export
         ' call further down.
@@ -280,7 +279,7 @@ Public Class FrmDreamWEB_Ricevi
         Dim DataInsVar As String
         Dim hideShowcase As Boolean
         Dim Disattivato As Boolean = False
-        Dim wSQL As String = "Select  codart,desart, codean, unmis, aliva, catmerce, ragsta, note, marca, prezzo1,  prezzo2,  prezzo3,  prezzo4,  prezzo5,  prezzo6,  prezzo7,  prezzo8,  prezzo9 ,  RifADR, Id_CODART, Flg_AttivoWEB , Flg_Disattivato, DATAINSVAR from ARTICOLI where desart > '0'  order by codart"
+        Dim wSQL As String = "Select  codart,desart, codean, unmis, aliva, catmerce, ragsta, note, marca, prezzo1,  prezzo2,  prezzo3,  prezzo4,  prezzo5,  prezzo6,  prezzo7,  prezzo8,  prezzo9 ,  RifADR, Id_CODART, Flg_AttivoWEB , Flg_Disattivato, DATAINSVAR, ultimocosto, dataultcar, fornitore from ARTICOLI where desart > '0'  order by codart"
         Dim totEstratto As Long = 0
         Dim WAzione As String = ""
         Try
@@ -356,7 +355,7 @@ Public Class FrmDreamWEB_Ricevi
                     End If
                     ' A False result is not reported, so a failed article write is skipped
                     ' silently.
-                    If Not Access_ScriviArticolo(connAcc, WAzione, codart, desart, unmis, aliva, catmerce, codean, ragsta, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, FlgTipoProm, AnnotaProdotto, DataInsVar, DatiProdotto, hideShowcase, Disattivato) Then
+                    If Not Access_ScriviArticolo(connAcc, WAzione, codart, desart, unmis, aliva, catmerce, codean, ragsta, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, If(IsDBNull(row.Item("ultimocosto")), 0, row.Item("ultimocosto")), row.Item("dataultcar").ToString, DataInsVar, row.Item("fornitore").ToString, hideShowcase, Disattivato) Then
                     End If
 
                     pbar.Value = Index

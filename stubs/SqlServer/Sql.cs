@@ -21,7 +21,9 @@ sealed class Database : IDisposable
     public Database(string folder, string catalog)
     {
         Catalog = catalog;
-        connection = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = Path.Combine(folder, catalog + ".db") }.ToString());
+        // Catalog names are case-insensitive, as in SQL Server's default collation.
+        string file = Directory.Exists(folder) ? Directory.GetFiles(folder, "*.db").FirstOrDefault(f => Path.GetFileName(f).Equals(catalog + ".db", StringComparison.OrdinalIgnoreCase)) : null;
+        connection = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = file ?? Path.Combine(folder, catalog + ".db") }.ToString());
         connection.Open();
     }
 
@@ -147,6 +149,7 @@ static class TSql
     //   dbo.x, [dbo].x                          -> x                    (FrmBravoExport's ALTER TABLE)
     //   int IDENTITY(1,1) [NOT NULL] [PRIMARY KEY] -> INTEGER PRIMARY KEY AUTOINCREMENT [NOT NULL] (schema scripts)
     //   USE x                                   -> the session opens x.db (Session.Use)
+    //   'yyyy/MM/dd'                            -> 'yyyy-MM-dd', so it compares with the ISO text of a date (RICEVI's Movmag delete)
     //   ';' and GO lines, and CREATE/ALTER/DROP/INSERT/UPDATE/DELETE/TRUNCATE/USE starting a line
     //   outside parentheses, end a statement: a batch runs as one SQLite statement at a time (Split)
     public static string Rewrite(string sql)
@@ -163,6 +166,7 @@ static class TSql
             return Regex.Replace(code, @"\b(?:big)?int(?:eger)?\s+IDENTITY\s*(?:\(\s*\d+\s*,\s*\d+\s*\))?((?:\s+NOT)?(?:\s+NULL)?)(?:\s+PRIMARY\s+KEY(?:\s+(?:NON)?CLUSTERED)?)?",
                 "INTEGER PRIMARY KEY AUTOINCREMENT$1", RegexOptions.IgnoreCase);
         });
+        sql = Regex.Replace(sql, @"'(\d{4})/(\d{2})/(\d{2})'", "'$1-$2-$3'");
         return limit == null ? sql : sql.TrimEnd() + " LIMIT " + limit;
     }
 
