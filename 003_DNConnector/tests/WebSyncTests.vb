@@ -48,7 +48,7 @@ Public Class WebSyncTests
                 "values ('2026-12-01','CAMAG','02','','7','2026-12-01','A1','Pizza',1,3,2,0,0,0,6,'R',0,0,'01')")
             run.SetSetting("SqlServer", "127.0.0.1," & sql.Port)
             Dim az = AccessFile.Create(run, "azienda.az", Credenziali & "('DRWEB_ACTION','RICEVI');" & Articolo("A1", "Pizza", "2.25", 0) &
-                "insert into [Categorie Merceologiche] values ('C1','Pizze');insert into Artforn values ('OLD','X','0105');" &
+                "insert into [Categorie Merceologiche] values ('C1','Pizze');insert into Artforn (codartf,[Codice Forn]) values ('OLD','0105');" &
                 "insert into MOVMAG (DATREG,CODMOV,CODMAG,CODART,DESART,NUMDOC,QUANTI,SEGNO) values (datetime('now','localtime'),'VEN','01','A1','Pizza','1',2,-1);")
             run.Start()
             ProgramRun.Xdo("key --window " & run.WaitWindow("^FrmDreamWEB_Ricevi$") & " space")
