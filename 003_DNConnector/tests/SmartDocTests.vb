@@ -141,8 +141,8 @@ Public Class SmartDocTests
         Using sql As New SqlStandIn, r = Run(sql)
             sql.CreateDatabase("Zalridex")
             sql.Execute("Zalridex", "INSERT INTO ARTICOLI_MARCHE VALUES (9, 'OLD', 'OLD'); INSERT INTO ARTICOLI_CODICI VALUES (9, 'OLD', 'OLD')")
-            AccessFile.Create(r, "azienda.az", "INSERT INTO Articoli_marche VALUES ('A2', 'BOSCH'), ('A1', 'MAKITA'), ('A3', ''), ('A1', 'BOSCH');" &
-                "INSERT INTO artForn VALUES ('A4', '0500', 'F-A4'), ('A1', '0400', 'F-A1'), ('A2', '0300', 'F-A2'), ('A3', '0500', NULL);")
+            AccessFile.Create(r, "azienda.az", "INSERT INTO Articoli_marche (codart, marca) VALUES ('A2', 'BOSCH'), ('A1', 'MAKITA'), ('A3', ''), ('A1', 'BOSCH');" &
+                "INSERT INTO artForn (codartf, [codice forn], [codice per fornitore]) VALUES ('A4', '0500', 'F-A4'), ('A1', '0400', 'F-A1'), ('A2', '0300', 'F-A2'), ('A3', '0500', NULL);")
             r.Start("ZALRIDEX_INVI")
             Dim w = r.WaitWindow("^Export da Zalridex$")
             ClickAt(r, w, 136, 166, 634, 317)
