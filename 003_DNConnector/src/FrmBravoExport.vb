@@ -154,9 +154,7 @@ Public Class FrmBravoExport
             End If
             'Aggiunta 23-03-2023 
             'la tipologia deve sempre fisico (2L)
-            If soggett = 0 Or soggett = 1 Then
-                ItemType = 2
-            End If
+            ItemType = 2
 
             'End Aggiunta
 
@@ -934,7 +932,7 @@ Public Class FrmBravoExport
         Call FenSql.EseguiQuerySQL(dichiarazioni.Fwstrconn, sql)
         sql = "CREATE TABLE Parametri (Chiave nvarchar(25) PRIMARY KEY not null,Valore nvarchar(255) not null)"
         Call FenSql.EseguiQuerySQL(dichiarazioni.Fwstrconn, sql)
-        sql = "CREATE TABLE Clienti_Articoli (CODCLI nvarchar(8)  not null, CODART nvarchar(25) not null, CODEAN nvarchar(25)  null , DESCR1 nvarchar(125) null , DESCR2 nvarchar(125) null ,  DESCR3 nvarchar(125) null)"
+        sql = "CREATE TABLE Clienti_Articoli (CODCLI nvarchar(8)  not null, CODART nvarchar(25) not null, CODEAN nvarchar(25)  null , DESCR1 nvarchar(125) null , DESCR2 nvarchar(125) null ,  DESCR3 nvarchar(125) null, CODARTF nvarchar(25) null, FLAGECR nvarchar(5) null)"
 
         Call FenSql.EseguiQuerySQL(dichiarazioni.Fwstrconn, sql)
 
