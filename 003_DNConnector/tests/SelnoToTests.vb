@@ -27,7 +27,7 @@ Public Class SelnoToTests
                 "INSERT INTO articoli (codart, desart, prezzo1, pezcon, DataInsVar, Flg_Disattivato) VALUES ('ab-12/x', 'Vite inox', 1.5, 2, '2025-03-04 00:00:00', 0), ('OLD', 'Vecchio', 1, 1, NULL, 1);" &
                 "INSERT INTO tipiclifo VALUES ('01', 'Ingrosso con descrizione lunga'); INSERT INTO [Categorie Merceologiche] VALUES ('A', 'Ferramenta');" &
                 "INSERT INTO Pagamenti VALUES ('RB', 'Ricevuta bancaria'); INSERT INTO Aspbeni VALUES ('SC', 'Scatola');" &
-                "INSERT INTO artforn VALUES ('ab-12/x', '01040009', 5, 2, 1, 12.5, 13, 'F-1'), ('ab-12/x', '0104001', 0, 0, 0, 1, 1, '');")
+                "INSERT INTO artforn (codartf, [Codice forn], [Sconto 1], [Sconto 2], Sconto3, [Ultimo prezzo], [Ultimo prezzolis], [Codice per fornitore]) VALUES ('ab-12/x', '01040009', 5, 2, 1, 12.5, 13, 'F-1'), ('ab-12/x', '0104001', 0, 0, 0, 1, 1, '');")
             run.Start("SELNOTO_AUTO")
             Assert.True(run.WaitExit())
 
