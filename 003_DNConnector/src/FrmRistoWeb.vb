@@ -211,7 +211,6 @@ Public Class FrmRistoWeb
                     ArticoloAttivo = rwart("Flg_Attivoweb")
                 End If
 
-                ' Both locations are always sent empty.
                 ubicaz1 = ""
                 ubicaz2 = ""
                 lblcodart.Text = nRecord.ToString & " / " & TotRecord.ToString
@@ -233,7 +232,7 @@ Public Class FrmRistoWeb
                 End If
                 ' A failed write only shows a message and the loop goes on with the next article.
                 ' An exception instead stops every remaining row.
-                If Not DreamWeb_ScriviArticolo(sqlConnection, opzione, codart, desart, unmis, aliva, catmerce, codean, collage, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimoCosto, ubicaz1, DATAINSVAR, ubicaz2, ArticoloAttivo, articoloDisattivato, IdArticolo) Then
+                If Not DreamWeb_ScriviArticolo(sqlConnection, opzione, codart, desart, unmis, aliva, catmerce, codean, collage, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimoCosto, rwart("dataultcar").ToString, DATAINSVAR, rwart("codultf").ToString, ArticoloAttivo, articoloDisattivato, IdArticolo) Then
                     MsgBox("Errore Scrivendo = " & codart)
                 End If
             Next

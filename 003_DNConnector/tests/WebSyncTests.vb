@@ -73,12 +73,13 @@ Public Class WebSyncTests
             sql.Execute("RistoWeb", "insert into Articoli (codart, desart) values ('A1','Vecchia'); insert into Sale values ('S0','Chiusa')")
             run.SetSetting("SqlServer", "127.0.0.1," & sql.Port)
             AccessFile.Create(run, "azienda.az", Credenziali & "('DRWEB_ACTION','RISTOWEB');" & Articolo("A1", "Pizza", "2.25", 0) & Articolo("B2", "Birra", "1", 0) &
+                "update articoli set dataultcar = '2024-03-05 00:00:00', codultf = 'F9' where codart = 'A1';" &
                 "insert into RISTO_CATEG values ('C1','Pizze',1),('C9','Magazzino',0);" &
                 "insert into MULTICODICI values ('S1','Sala grande','SAL',NULL),('T1','Tavolo 1','TAV','S1'),('M1','Marca','MAR',NULL);")
             run.Start()
             ProgramRun.Xdo("key --window " & run.WaitWindow("^FrmRistoWeb$") & " space")
             Assert.Contains("fatto! in", run.Answer("^DNConnector$"))
-            Assert.Equal({"A1 Pizza", "B2 Birra"}, sql.Query("RistoWeb", "select codart, desart from Articoli order by codart").Rows.Cast(Of Data.DataRow).Select(Function(r) r(0) & " " & r(1)))
+            Assert.Equal({"A1 Pizza 05/03/2024 F9", "B2 Birra  "}, sql.Query("RistoWeb", "select codart, desart, dataultcar, fornitore from Articoli order by codart").Rows.Cast(Of Data.DataRow).Select(Function(r) r(0) & " " & r(1) & " " & If(r(2).Equals(#1/1/1900#), "", Format(r(2), "dd/MM/yyyy")) & " " & r(3)))
             Assert.Equal("C1 Pizze", String.Join(",", sql.Query("RistoWeb", "select codice, descrizione from Catmerce").Rows.Cast(Of Data.DataRow).Select(Function(r) r(0) & " " & r(1))))
             Assert.Equal("S1 Sala grande", String.Join(",", sql.Query("RistoWeb", "select codice, descrizione from Sale").Rows.Cast(Of Data.DataRow).Select(Function(r) r(0) & " " & r(1))))
             Assert.Equal("T1 S1", String.Join(",", sql.Query("RistoWeb", "select codice, Idsala from TAVOLI").Rows.Cast(Of Data.DataRow).Select(Function(r) r(0) & " " & r(1))))
