@@ -64,7 +64,7 @@ Public Class ProgramRun
         Return Tool("xdotool", args)
     End Function
 
-    Private Shared Function Tool(name As String, args As String) As String
+    Public Shared Function Tool(name As String, args As String) As String
         Dim psi As New ProcessStartInfo(name, args)
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True

@@ -84,13 +84,6 @@ Public Module AccessFile
     End Function
 
     Public Function Query(file As String, sql As String) As String
-        Dim psi As New ProcessStartInfo("sqlite3", """" & file & """ """ & sql.Replace("""", "\""") & """")
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        Using p = Process.Start(psi)
-            Dim output = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output.Trim()
-        End Using
+        Return ProgramRun.Tool("sqlite3", """" & file & """ """ & sql.Replace("""", "\""") & """")
     End Function
 End Module
