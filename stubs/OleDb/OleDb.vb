@@ -142,15 +142,18 @@ Namespace Global.System.Data.OleDb
         ' Dates go in as ISO text; date text bound to a date column is read as Jet reads it.
         Private Function JetValue(value As Object, column As String) As Object
             Dim d As Date
-            If TypeOf value Is Date Then Return CDate(value).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
-            If TypeOf value Is String AndAlso connection.IsDateColumn(column) AndAlso JetDate(CStr(value), d) Then
-                Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
-            End If
+            If TypeOf value Is Date Then Return IsoText(CDate(value))
+            If TypeOf value Is String AndAlso connection.IsDateColumn(column) AndAlso JetDate(CStr(value), d) Then Return IsoText(d)
             Return If(value, DBNull.Value)
         End Function
 
         Friend Shared Function JetDate(text As String, ByRef d As Date) As Boolean
             Return Date.TryParse(text, CultureInfo.GetCultureInfo("it-IT"), DateTimeStyles.AllowWhiteSpaces, d)
+        End Function
+
+        ' A date as it is kept in the file.
+        Friend Shared Function IsoText(d As Date) As String
+            Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
         End Function
     End Class
 
@@ -220,7 +223,7 @@ Namespace Global.System.Data.OleDb
         Public Overrides Function Invoke(args() As Object) As Object
             Dim d As Date
             If TypeOf args(0) Is DBNull OrElse Not OleDbCommand.JetDate(CStr(args(0)), d) Then Return DBNull.Value
-            Return d.ToString("yyyy-MM-dd 00:00:00", CultureInfo.InvariantCulture)
+            Return OleDbCommand.IsoText(d.Date)
         End Function
     End Class
 
@@ -230,7 +233,7 @@ Namespace Global.System.Data.OleDb
         Public Overrides Function Invoke(args() As Object) As Object
             Dim d As Date
             If TypeOf args(0) Is DBNull OrElse Not OleDbCommand.JetDate(CStr(args(0)), d) Then Return DBNull.Value
-            Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+            Return OleDbCommand.IsoText(d)
         End Function
     End Class
 
