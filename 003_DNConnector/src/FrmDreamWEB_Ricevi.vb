@@ -19,8 +19,8 @@ Public Class FrmDreamWEB_Ricevi
 
         RiceviArticoli("c:\dream2000\DRWEB_articoli.csv", PbarARticoli)
         ' RiceviArtforn below always inserts and never checks for an existing row, so local
-        ' Artforn rows are cleared first. The supplier code (codconto) is kept in [Codice Forn].
-        SelnoTo.ACCESSEseguiQuery(lbldatabaseDream.Text, "Delete * from Artforn where [Codice Forn] not like '0104*'")
+        ' Artforn rows are cleared first, all but the customers' ([Codice Forn] 0104...).
+        SelnoTo.ACCESSEseguiQuery(lbldatabaseDream.Text, "Delete * from Artforn where [Codice Forn] not like '0104%'")
         RiceviArtforn("c:\dream2000\DRWEB_artforn.csv", PbarArtforn)
         ' ExportaMOMA reads the deposit from lbldep.Text, so it has to be set before the export
         ' call further down.

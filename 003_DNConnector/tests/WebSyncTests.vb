@@ -35,7 +35,8 @@ Public Class WebSyncTests
     End Sub
 
     ' RICEVI: Importa brings the web tables, articles, supplier codes and the deposit's transfers into
-    ' the Access file (and the CSV files), sends the deposit's own movements back, and ends.
+    ' the Access file (and the CSV files), sends the deposit's own movements back, and ends. The
+    ' local supplier codes are replaced; the customers' (0104...) stay.
     <Fact>
     Public Sub RiceviImportsFromZenreRelSendsTheDepositMovementsAndEnds()
         Using sql As New SqlStandIn(), run As New ProgramRun(ProgramRun.BuiltFolder("003_DNConnector"), "DNConnector.exe")
@@ -48,7 +49,7 @@ Public Class WebSyncTests
                 "values ('2026-12-01','CAMAG','02','','7','2026-12-01','A1','Pizza',1,3,2,0,0,0,6,'R',0,0,'01')")
             run.SetSetting("SqlServer", "127.0.0.1," & sql.Port)
             Dim az = AccessFile.Create(run, "azienda.az", Credenziali & "('DRWEB_ACTION','RICEVI');" & Articolo("A1", "Pizza", "2.25", 0) &
-                "insert into [Categorie Merceologiche] values ('C1','Pizze');insert into Artforn (codartf,[Codice Forn]) values ('OLD','0105');" &
+                "insert into [Categorie Merceologiche] values ('C1','Pizze');insert into Artforn (codartf,[Codice per Fornitore],[Codice Forn]) values ('OLD','X1','0105001'),('CLI','X5','0104005');" &
                 "insert into MOVMAG (DATREG,CODMOV,CODMAG,CODART,DESART,NUMDOC,QUANTI,SEGNO) values (datetime('now','localtime'),'VEN','01','A1','Pizza','1',2,-1);")
             run.Start()
             ProgramRun.Xdo("key --window " & run.WaitWindow("^FrmDreamWEB_Ricevi$") & " space")
@@ -57,7 +58,7 @@ Public Class WebSyncTests
             Assert.Equal("C1|Pizze web" & vbLf & "C7|Dolci", AccessFile.Query(az, "select * from [Categorie Merceologiche] order by codice"))
             Assert.Equal({"C7;Dolci", "C1;Pizze web"}, File.ReadAllLines(Path.Combine(run.WorkDir, "c:\dream2000\DRWEB_catmerce.csv")))
             Assert.Equal("Pizza web|8.0|2.25|F9", AccessFile.Query(az, "select desart, prezzo1, ultimocosto, codultf from articoli"))
-            Assert.Equal("A1|BC1|0104001", AccessFile.Query(az, "select codartf, [Codice per Fornitore], [Codice Forn] from Artforn"))
+            Assert.Equal("A1|BC1|0104001" & vbLf & "CLI|X5|0104005", AccessFile.Query(az, "select codartf, [Codice per Fornitore], [Codice Forn] from Artforn order by codartf"))
             Assert.Equal("VEN|01|-1" & vbLf & "CAMAG|01|1", AccessFile.Query(az, "select CODMOV, CODMAG, SEGNO from MOVMAG order by NUMREG"))
             Dim sent = sql.Query("ZenreRel", "select CODMOV, CODMAG, DEPCREAZIONE from MOVMAG where CODMOV='VEN'").Rows
             Assert.Equal({"VEN", "02", "02"}, sent(0).ItemArray.Select(Function(v) CStr(v)))
