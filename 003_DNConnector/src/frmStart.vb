@@ -141,10 +141,14 @@ Public Class frmStart
     End Sub
 
     Private Sub cmdSelnoTo_letture_Click(sender As Object, e As EventArgs) Handles cmdSelnoTo_letture.Click
-
+        frmSmartdoc_lettura.ShowDialog()
     End Sub
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
+        FrmAppoggioSQL.ShowDialog()
+    End Sub
 
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+        frmSmartINV.ShowDialog()
     End Sub
 End Class

@@ -87,6 +87,25 @@ Public Class SmartDocTests
         End Using
     End Sub
 
+    ' From the start window (left open by SMARTDOC_D), SelnoTo_letture, Smart_Inv and Terminale
+    ' open the windows of SELNOTO_L, SMARTINV and TERMINALE_EXP.
+    <Theory>
+    <InlineData(151, "^Lettura SmartDOC$")>
+    <InlineData(180, "^Smart INV$")>
+    <InlineData(268, "^FrmAppoggioSQL$")>
+    Public Sub StartButtonsOpenTheirWindows(buttonY As Integer, title As String)
+        Using sql As New SqlStandIn, r = Run(sql)
+            sql.CreateDatabase("SmartDoc")
+            sql.Execute("SmartDoc", Readings.Replace("DOC20261205", "INV20261205"))
+            sql.CreateDatabase("Terminale")
+            File.Copy(Path.Combine(sql.Folder, "Terminale.db"), Path.Combine(sql.Folder, "SvilSelnoTo_Velrania.db"))
+            AccessFile.Create(r, "azienda.az")
+            r.Start("SMARTDOC_D=DOC1")
+            ClickAt(r, r.WaitWindow("^Dr-Connector Start$"), 170, buttonY, 340, 340)
+            r.WaitWindow(title)
+        End Using
+    End Sub
+
     ' The SmartDoc articles are emptied, then the Access articles with an EAN longer than 5 are
     ' walked in code order, each code shown (the last shown is A2: A3's EAN is short).
     <Fact>
