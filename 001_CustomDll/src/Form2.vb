@@ -64,19 +64,22 @@ Public Partial Class Form2
                 ' An empty file returns before any port is opened, and the file is left in the
                 ' folder.
                 If listComandi.Count = 0 Then
+                    MyFileReader.Close()
+                    MyFileStream.Close()
                     Return
                 End If
 
-                OpenPort()
+                Dim stampato As Boolean = OpenPort()
 
                 'PRINT
                 For indexComandi As Integer = 0 To listComandi.Count - 1
-                    ' Sending stops at the first failing line. The number shown is 1-based, so a
-                    ' failure on the third line reports 3. The file is still deleted and the port
-                    ' closed afterwards.
+                    ' Nothing is sent when the port did not open, and sending stops at the first
+                    ' failing line. The number shown is 1-based, so a failure on the third line
+                    ' reports 3. The file is then kept for a later run; the port is closed.
+                    If Not stampato Then Exit For
                     If SendCommand(listComandi(indexComandi)) = False Then
                         MsgBox(String.Format("Errore durante l'invio del comando alla riga: {0}", indexComandi + 1), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "CustomDDL")
-                        Exit For
+                        stampato = False
                     End If
                 Next
                 ' Both must be closed before File.Delete, because this handle does not share
@@ -84,12 +87,12 @@ Public Partial Class Form2
                 MyFileReader.Close()
                 MyFileStream.Close()
                 'delete file
-                File.Delete(MyFileRecepit(index))
+                If stampato Then File.Delete(MyFileRecepit(index))
 
                 ClosePort()
             Next
         Catch ex As Exception
-            ' Any exception ends the loop here, without deleting the file or closing the port.
+            ' Any exception ends the loop here, without deleting the file; an open port is closed.
             MessageBox.Show(String.Format("Errore durante la stampa dello scontrino: {0}", ex.ToString()))
             If MyFileReader IsNot Nothing Then
                 MyFileReader.Close()
@@ -97,6 +100,7 @@ Public Partial Class Form2
             If MyFileStream IsNot Nothing Then
                 MyFileStream.Close()
             End If
+            If buttonClosePort.Enabled Then ClosePort()
             MyBase.Dispose()
             Close()
         End Try
@@ -128,8 +132,9 @@ Public Partial Class Form2
     End Sub
 
 
-    Private Sub OpenPort()
-        Dim response As New CeFdllWrap.DataReturn.BaseResponse(0, 0)
+    Private Function OpenPort() As Boolean
+        ' Stays Nothing, a port not opened, when no open call is made.
+        Dim response As CeFdllWrap.DataReturn.BaseResponse = Nothing
         Try
             If CurrentCom = ComunicationType.Ethernet Then
                 Dim ipcheck As New Regex("^([1-9]|[1-9][0-9]|1[0-9][0-9]|2[0-4][0-9]|25[0-5])(\.([0-9]|[1-9][0-9]|1[0-9][0-9]|2[0-4][0-9]|25[0-5])){3}$")
@@ -196,7 +201,8 @@ Public Partial Class Form2
                 buttonSendCommand.Enabled = False
             End If
         End Try
-    End Sub
+        Return buttonSendCommand.Enabled
+    End Function
 
     Private Function SendCommand(ByVal command As String) As Boolean
         Dim ret As Boolean = True
@@ -206,12 +212,12 @@ Public Partial Class Form2
 
             Dim responseText As CeFdllWrap.DataReturn.BaseResponse = CeFdllWrap.CeFWrapper.Instance.SendCommand(command)
 
-            ' Every command is followed by a read. Only PrinterError above zero counts as failure,
-            ' and the returned data is only logged.
+            ' Every command is followed by a read. A PrinterError above zero in the send or the read
+            ' counts as failure, and the returned data is only logged.
             Dim response As CeFdllWrap.DataReturn.ReadPortResponse = CeFdllWrap.CeFWrapper.Instance.ReadPort()
             LogText(String.Format("ReadPort - BytesRead: {0}, Data: {1}, PrinterError: {2}", response.ByteRead, response.Data, response.PrinterError))
 
-            If response.PrinterError > 0 Then
+            If responseText.PrinterError > 0 OrElse response.PrinterError > 0 Then
                 ret = False
                 Return ret
             End If

@@ -54,14 +54,14 @@ Public Class ReceiptTests
     End Sub
 
     <Fact>
-    Public Sub PrinterAddressThatIsNotAnAddressSendsNothing()
+    Public Sub PrinterAddressThatIsNotAnAddressSendsNothingAndKeepsTheReceipt()
         Using run = NewRun("riga uno", "riga due")
             run.SetSetting("IpAdress", "stampante")
             run.Start()
             Assert.Contains("Ip Address format not valid", run.Answer("^Error$"))
-            Assert.Contains("alla riga: 1", run.Answer("^CustomDDL$"))
             Assert.True(run.WaitExit())
             Assert.False(File.Exists(Journal(run)))
+            Assert.True(File.Exists(Path.Combine(run.WorkDir, "scontrini", "scontrino.txt")))
         End Using
     End Sub
 End Class

@@ -48,7 +48,7 @@ Module p7mXmlConverter
 
         For Each node As XmlNode In children
             If node.Name = "FatturaElettronicaBody" Then
-                node.AppendChild(allegati)
+                node.AppendChild(allegati.CloneNode(True))
             End If
         Next
 

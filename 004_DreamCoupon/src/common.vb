@@ -120,7 +120,7 @@ Module common
         Dim dataSet As New DataSet
         Dim objconnection As New System.Data.OleDb.OleDbConnection(stringaconnessione)
         ' The connection is opened outside the Try, so an open failure reaches the caller. A query
-        ' failure instead shows a message and returns Nothing.
+        ' failure instead shows a message and returns an empty table.
         objconnection.Open()
         Dim dataAdapter As New System.Data.OleDb.OleDbDataAdapter(strsql, objconnection)
 
@@ -131,7 +131,7 @@ Module common
         Catch EX As Exception
 
             MessageBox.Show("Impossibile aprire dB  " & nomedb & " in " & EX.Source)
-            LeggiTabellaAccess = Nothing
+            LeggiTabellaAccess = New DataTable
 
         Finally
             objconnection.Close()
@@ -175,11 +175,11 @@ Module common
                 Dim dataSet As New DataSet
 
                 sqlDataAdapter.Fill(dataSet)
-                ' After a failure the message is shown and the function returns Nothing, so
-                ' callers get no table.
+                ' After a failure the message is shown and the function returns an empty table.
                 Return dataSet.Tables(0)
             Catch EX As Exception
                 MsgBox("Errore ! " & EX.Message & " in " & EX.Source)
+                Return svuotatabella
             End Try
 
         End Using
@@ -283,8 +283,7 @@ Module common
         Try
             objSqlConnection.Open()
             objSqlCommand = New SqlClient.SqlCommand(strsql, objSqlConnection)
-            ' Returns rows affected. An error also returns 0, so a failure looks the same as a
-            ' statement that touched no rows.
+            ' Returns rows affected, or -1 after an error.
             EseguiQuery = objSqlCommand.ExecuteNonQuery
             objSqlCommand.Dispose()
             objSqlConnection.Close()
@@ -292,7 +291,7 @@ Module common
             Exit Function
         Catch ex As Exception
             MsgBox("Esegui query error " & ex.Message)
-            EseguiQuery = 0
+            EseguiQuery = -1
             If objSqlConnection.State = ConnectionState.Open Then objSqlConnection.Close()
             Exit Function
         Finally
@@ -308,8 +307,8 @@ Module common
         cmb.DisplayMember = "Descrizione"
         cmb.ValueMember = "CODICE"
         cmb.DropDownStyle = ComboBoxStyle.DropDownList
-        ' Needs at least one row, because selecting index 0 on an empty list raises an error.
-        cmb.SelectedIndex = 0
+        ' An empty list has no index 0 to select.
+        If cmb.Items.Count > 0 Then cmb.SelectedIndex = 0
     End Sub
     Sub CaricaCombo_Dynamic(ByVal cmb As ComboBox, ByVal strconn As String, ByVal Strsql As String, ByVal Seleziona As Boolean)
         Dim dt As DataTable = EstraiDatiTabella(strconn, Strsql)
@@ -325,11 +324,12 @@ Module common
             cod = IIf(readRow.Item(0) Is DBNull.Value, 0, readRow.Item(0))
             desc = IIf(readRow.Item(1) Is DBNull.Value, "", readRow.Item(1).ToString)
             If cod > 0 And Len(desc) > 0 Then
-                cmb.Items.Add(desc)
-                cmb.SelectedItem.Value = cod.ToString
+                ' The item shows the description (its Key) and keeps the code as its Value.
+                cmb.DisplayMember = "Key"
+                cmb.Items.Add(New DictionaryEntry(desc, cod.ToString))
             End If
         Next
-        cmb.SelectedIndex = 0
+        If cmb.Items.Count > 0 Then cmb.SelectedIndex = 0
         cmb.DropDownStyle = ComboBoxStyle.DropDownList
     End Sub
 

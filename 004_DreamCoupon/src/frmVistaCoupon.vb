@@ -5,12 +5,12 @@ Public Class FrmVistaCoupon
 
     Private datasys As String
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Captured once at load, day first, so the expiry filter keeps this day even if the form
-        ' stays open past midnight.
-        datasys = Format(Now, "dd/MM/yyyy")
+        ' Captured once at load, year first (read the same in any locale), so the expiry filter
+        ' keeps this day even if the form stays open past midnight.
+        datasys = Format(Now, "yyyy-MM-dd")
         ' The first command-line argument names the database; the default path applies only when
         ' none is given.
-        common.mydatabaseDream = Microsoft.VisualBasic.Command
+        common.mydatabaseDream = If(Environment.GetCommandLineArgs().Skip(1).FirstOrDefault(), "")
         If common.mydatabaseDream.Length = 0 Then
             common.mydatabaseDream = "e:\dreamw\negozio2-coupon.az"
         End If

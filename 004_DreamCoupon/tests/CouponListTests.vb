@@ -13,12 +13,13 @@ Public Class CouponListTests
         Using run As New ProgramRun(ProgramRun.BuiltFolder("004_DreamCoupon"), "DreamCoupon.exe")
             Dim day = Function(d As Date) "'" & d.ToString("yyyy-MM-dd HH:mm:ss") & "'"
             ' Inserted out of order: D'Angelo's coupon expires today, Rossi's in 2099 and yesterday.
-            Sqlite(Path.Combine(run.WorkDir, "coupon.az"), File.ReadAllText(ProgramRun.RepoFile("stubs/OleDb/dream.sql")) &
+            Sqlite(Path.Combine(run.WorkDir, "coupon prova.az"), File.ReadAllText(ProgramRun.RepoFile("stubs/OleDb/dream.sql")) &
                 "INSERT INTO piacon (RIFCONTO, Ragsoc, Indirizzo, Citta) VALUES ('C01', 'Rossi Mario', 'Via Roma 1', 'Bari'), ('C02', 'D''Angelo Anna', 'Via Po 2', 'Reggio nell''Emilia');" &
                 "INSERT INTO Coupon (Data, CodCliente, DataScadenza, Status) VALUES " &
                 $"({day(#1/10/2025#)}, 'C02', {day(Date.Today)}, 'A'), ({day(#1/10/2025#)}, 'C01', {day(#1/1/2099#)}, 'A'), " &
                 $"({day(#1/10/2025#)}, 'C01', {day(Date.Today.AddDays(-1))}, 'A');")
-            run.Start("coupon.az")
+            ' A file name with a space, quoted on the command line as a shell does.
+            run.Start("""coupon prova.az""")
             Dim w = run.WaitWindow("^Elenco Coupon$")
 
             Assert.Equal("RDR", Estrai(run, w, 0, Nothing))

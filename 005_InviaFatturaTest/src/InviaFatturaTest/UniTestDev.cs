@@ -137,7 +137,7 @@ namespace InviaFatturaTest
                             ufs.Position = ufs.Position - flag;
                             if (deadletter++ < retryAttempts)
                             {
-                                throw ex;
+                                continue;
                             }
                             else
                             {
@@ -242,6 +242,7 @@ namespace InviaFatturaTest
                     catch
                     {
                         System.Windows.Forms.MessageBox.Show("Errore stringa Database: query=" + stringasqla + "--- conn=" + connectiondba);
+                        throw;
                     }
                 }
                 else
@@ -315,6 +316,7 @@ namespace InviaFatturaTest
                         catch
                         {
                             System.Windows.Forms.MessageBox.Show("Errore stringa Database: query=" + stringasqlsend + "--- conn=" + connectiondbsend);
+                            throw;
                         }
 
                         estratto = string.Format("IdSdi[{0}] Data[{1}]", result.IdSdi, result.DateSdi);
