@@ -238,6 +238,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella" & table & " Modo= " & modo, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -268,6 +270,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella" & table & " Modo= " & modo, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -347,6 +351,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE02_Itemcategories ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -382,6 +388,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE02_Itemcategories ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -418,6 +426,8 @@ Module bravo2020
             ' failed.
             MessageBox.Show(ex.Message, table & " Modo = " & modo & " Chiave = " & IdERP, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
     End Function
     ''' <summary>
@@ -453,6 +463,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, table & " Modo = " & modo & " Chiave = " & IdERP, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
     End Function
     ''' <summary>
@@ -484,6 +496,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, table & " Modo = " & modo & " Chiave = " & Codice, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
     End Function
     Public Function Bravo2020ScriviBDE_02_ItemCategories(ByVal modo As String, ByVal IdERP As String, ByVal Name As String, ByVal Description As String, ByVal IdERPItemMacroCategory As Long) As Boolean
@@ -510,6 +524,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE02_Itemcategories ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -535,6 +551,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE05_UoMComparation ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -564,6 +582,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE11_ItemUOMComparations ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -591,6 +611,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE12_ItemsCosts ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -628,6 +650,8 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE13ItemsCosts ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
+        Finally
+            conn.Close()
         End Try
     End Function
     ''' <summary>

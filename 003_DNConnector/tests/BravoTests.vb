@@ -19,13 +19,14 @@ INSERT INTO movmag (DatReg, CodMov, CodMag, DatDoc, CodArt, DesArt, Totale) VALU
 INSERT INTO Destinazioni VALUES ('01040023',1,'Magazzino','Via Po 9','Bari'), ('01040023',2,'Negozio','','');"
 
     ' BRAVO_SCRI: the window reads the Bravo database from c:\dream2000\bravo.ini, creates its own
-    ' tables there, and "Export vs Bravo" (the focused button) copies the Access data.
+    ' tables there, and "Export vs Bravo" (the focused button) copies the Access data. A pool of
+    ' two connections is enough, as each write gives its connection back.
     <Fact>
     Public Sub ExportCopiesTheAccessDataToBravo()
         Using sql As New SqlStandIn(), run As New ProgramRun(ProgramRun.BuiltFolder("003_DNConnector"), "DNConnector.exe")
             sql.CreateDatabase("Bravo")
             AccessFile.Create(run, "azienda.az", Data)
-            File.WriteAllText(Path.Combine(run.WorkDir, "c:\dream2000\bravo.ini"), sql.ConnectionString("Bravo"))
+            File.WriteAllText(Path.Combine(run.WorkDir, "c:\dream2000\bravo.ini"), sql.ConnectionString("Bravo") & " Max Pool Size=2;")
             run.Start("BRAVO_SCRI")
             ProgramRun.Xdo("key --window " & run.WaitWindow("^Bravo Export") & " space")
             Assert.Contains("Esecuzione terminata", run.Answer("^DNConnector$"))
