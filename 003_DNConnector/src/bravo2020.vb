@@ -83,7 +83,7 @@ Module bravo2020
             strquery = "INSERT INTO " & table & " (OrderNumber,IdCustSupp,IdJob,OrderDate,CreationDate) VALUES (@OrderNumber , @IdCustSupp, @IdJob, @OrderDate, @CreationDate )"
             cmd.CommandText = strquery
         Else
-            strquery = "UPDATE " & table & "   SET  OrderNumber=@OrderNumber,  IdCustSupp=@IdCustSupp, IdJob=@IdJob, OrderDate=@OrderDate, CreationDate=@Creationdate   WHERE IDERP=@OrderNumber"
+            strquery = "UPDATE " & table & "   SET  OrderNumber=@OrderNumber,  IdCustSupp=@IdCustSupp, IdJob=@IdJob, OrderDate=@OrderDate, CreationDate=@Creationdate   WHERE OrderNumber=@OrderNumber"
             cmd.CommandText = strquery
         End If
         Try
@@ -127,7 +127,7 @@ Module bravo2020
             strquery = "INSERT INTO " & table & " (OrderNumber,OrderRow,IdItem,IdJob,ExpectedDeliveryDate,ConfirmedDeliveryDate, IdUnitOfMeasure, RequiredQuantity, QtaEvasa, Annullato)  VALUES (@OrderNumber, @OrderRow, @IdItem, @IdJob, @ExpectedDeliveryDate, @ConfirmedDeliveryDate, @IdUnitOfMeasure, @RequiredQuantity , @QtaEvasa, @Annullato)"
             cmd.CommandText = strquery
         Else
-            strquery = "UPDATE " & table & "   SET  OrderNumber=@OrderNumber, OrderRow=@OrderRow,  IdItem=@IdItem, ExpectedDeliveryDate=@ExpectedDeliveryDate,ConfirmedDeliveryDate=@ConfirmedDeliveryDate, IdUnitOfMeasure=@IdUnitOfMeasure, RequiredQuantity=@RequiredQuantity, QtaEvasa=@QtaEvasa,   Annullato=@Annullato   WHERE OrderNumber=@OrderNumber"
+            strquery = "UPDATE " & table & "   SET  OrderNumber=@OrderNumber, OrderRow=@OrderRow,  IdItem=@IdItem, ExpectedDeliveryDate=@ExpectedDeliveryDate,ConfirmedDeliveryDate=@ConfirmedDeliveryDate, IdUnitOfMeasure=@IdUnitOfMeasure, RequiredQuantity=@RequiredQuantity, QtaEvasa=@QtaEvasa,   Annullato=@Annullato   WHERE OrderNumber=@OrderNumber AND OrderRow=@OrderRow"
             cmd.CommandText = strquery
         End If
         Try
@@ -175,7 +175,7 @@ Module bravo2020
             strquery = "INSERT INTO BDE_36_CUstomerOrdersEntries    (OrderNumber,OrderRow,IdItem,IdJob,ExpectedDeliveryDate,ConfirmedDeliveryDate,IdUnitOfMeasure,RequiredQuantity) VALUES (@OrderNumber , @OrderRow, @IdItem, @IdJob, @ExpectedDeliveryDate, @ConfirmedDeliveryDate, @IdUnitOfMeasure, @RequiredQuantity )"
             cmd.CommandText = strquery
         Else
-            strquery = "UPDATE BDE_36_CUstomerOrdersEntries SET  OrderNumber=@OrderNumber, OrderRow=@OrderRow, IdItem=@IdItem, IdJob=@IdJob, ExpectedDeliveryDate=@ExpectedDeliveryDate, ConfirmedDeliveryDate=@ConfirmedDeliveryDate, IdUnitOfMeasure=@IdUnitOfMeasure, RequiredQuantity=@RequiredQuantity   WHERE IDERP=@OrderNumber"
+            strquery = "UPDATE BDE_36_CUstomerOrdersEntries SET  OrderNumber=@OrderNumber, OrderRow=@OrderRow, IdItem=@IdItem, IdJob=@IdJob, ExpectedDeliveryDate=@ExpectedDeliveryDate, ConfirmedDeliveryDate=@ConfirmedDeliveryDate, IdUnitOfMeasure=@IdUnitOfMeasure, RequiredQuantity=@RequiredQuantity   WHERE OrderNumber=@OrderNumber AND OrderRow=@OrderRow"
             cmd.CommandText = strquery
         End If
         Try
@@ -501,8 +501,8 @@ Module bravo2020
         End Try
     End Function
     Public Function Bravo2020ScriviBDE_02_ItemCategories(ByVal modo As String, ByVal IdERP As String, ByVal Name As String, ByVal Description As String, ByVal IdERPItemMacroCategory As Long) As Boolean
-        Dim strInsert As String = "INSERT INTO BDE_01_ItemMacroCategories    (idERP, Name,  Description, IdERPItemMacroCategory  )  VALUES  (@IdERP, @Name, @Description, @IdERPItemMacroCategory)"
-        Dim strUpdate As String = "UPDATE BDE_01_ItemMacroCategories  SET  idERP=@idERP, Name=@Name, Description=@Description, IdERPItemMacroCategory=@IdERPItemMacroCategory   WHERE IDERP=@idERP"
+        Dim strInsert As String = "INSERT INTO BDE_02_ItemCategories    (idERP, Name,  Description, IdERPItemMacroCategory  )  VALUES  (@IdERP, @Name, @Description, @IdERPItemMacroCategory)"
+        Dim strUpdate As String = "UPDATE BDE_02_ItemCategories  SET  idERP=@idERP, Name=@Name, Description=@Description, IdERPItemMacroCategory=@IdERPItemMacroCategory   WHERE IDERP=@idERP"
 
         Dim strquery As String
         If modo = "U" Then
@@ -969,9 +969,8 @@ Module bravo2020
                         " VALUES ( @IdCodart,   @CostDate, @StandardCost, @LastCost, @AverageCost ) "
             cmd.CommandText = strquery
         Else
-            strquery = " UPDATE  BM_Items  SET Name=@Name, Description=@Description, PropositionTypeFinalBalance=@PropositionTypeFinalBalance,  " &
-                            "CommitmentType=@CommitmentType , OverproductionMode=@OverproductionMode,Nature=@Nature,  UseStocks=@UseStocks, " &
-                           "IdUnitOfMeasure=@IdUnitOfMeasure, DisableItem=@DisableItem   WHERE IDerp=@IdCodart"
+            strquery = " UPDATE  BDE_12_ItemsCosts  SET StandardCost=@StandardCost, LastCost=@LastCost, AverageCost=@AverageCost  " &
+                            " WHERE IdERPItem=@IdCodart AND CostDate=@CostDate"
             cmd.CommandText = strquery
         End If
         Try
