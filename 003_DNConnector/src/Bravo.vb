@@ -166,14 +166,14 @@ Module Bravo
 
             ' The comparison is strictly before the document date. A cost written earlier in this
             ' loop for the same date is not found.
-            strsql1 = "SELECT top 1 StandardCost  FROM [bravodb_sample].[dbo].[BM_ItemCostLists] where IDItem = " & idcodart & " and costDate<'" & DataDoc1.Replace("'", "''") & "' order by costdate desc"
+            strsql1 = "SELECT top 1 StandardCost  FROM BM_ItemCostLists where IDItem = " & idcodart & " and costDate<'" & DataDoc1.Replace("'", "''") & "' order by costdate desc"
             ' da cercare l'ultimo costo per effettuare i confronti 
             Standardcost = BravoUltimoCostoArt(strsql1)
 
             ' verifica se il costo e' diverso dall'ultimo costo
-            If Standardcost = valoreacq Then
-                ' This is an exact Single comparison. The stored StandardCost was rounded to four
-                ' decimals on write, so a total with a nonzero fifth decimal never matches it.
+            ' The stored StandardCost was rounded to four decimals on write, so the purchase value
+            ' is rounded the same way before the exact Single comparison.
+            If Standardcost = CSng(Math.Round(valoreacq, 4, MidpointRounding.AwayFromZero)) Then
                 aggiornaCosto = False
 
             End If
@@ -184,9 +184,8 @@ Module Bravo
             If aggiornaCosto = True Then
 
 
-                ' Arguments bind by position: the purchase value goes to StandardCost and
-                ' LastCost, netto (0) goes to AverageCost, and False goes to Deleted.
-                BravoScriviCosto("I", idcodart, idStock, DataDoc1, Lastcost, Averagecost, netto, False)
+                ' The purchase value is written as standard, last and average cost.
+                BravoScriviCosto("I", idcodart, idStock, DataDoc1, valoreacq, Lastcost, Averagecost, False)
             End If
 
         Next
@@ -244,7 +243,7 @@ Module Bravo
 
 
         ''' <summary>
-        ''' Only Modo "I" writes to BM_ItemCostLists.
+        ''' Modo "I" inserts a cost row; any other Modo updates the row of the same item, stock and date.
         ''' </summary>
         Public Function BravoScriviCosto(Modo, IdErp, IdStock, CostDate, StandardCost, LastCost, AverageCost, Deleted) As Boolean
 
@@ -261,17 +260,12 @@ Module Bravo
                               "( IdItem, IdStock, CostDate, StandardCost, LastCost, AverageCost, Deleted  )  " & _
                               " VALUES ( @IdCodart, @IdStock,  @CostDate, @StandardCost, @LastCost, @AverageCost, @Deleted ) "
         Else
-            cmd.CommandText = " UPDATE  BM_Items  " &
-                              "SET Name=@Name, " &
-                              "Description=@Description, " &
-                              "PropositionTypeFinalBalance=@PropositionTypeFinalBalance,  " &
-                              "CommitmentType=@CommitmentType , " &
-                              "OverproductionMode=@OverproductionMode," &
-                              "Nature=@Nature,  " &
-                              "UseStocks=@UseStocks, " &
-                              "IdUnitOfMeasure=@IdUnitOfMeasure, " &
-                              "DisableItem=@DisableItem  " &
-                              " WHERE IDerp=@IdCodart"
+            cmd.CommandText = " UPDATE  BM_ItemCostLists  " &
+                              "SET StandardCost=@StandardCost, " &
+                              "LastCost=@LastCost, " &
+                              "AverageCost=@AverageCost, " &
+                              "Deleted=@Deleted  " &
+                              " WHERE IdItem=@IdCodart AND IdStock=@IdStock AND CostDate=@CostDate"
         End If
 
 
@@ -384,7 +378,9 @@ Module Bravo
 
         Catch ex As ArgumentException
             MsgBox("Errore in leggidescrizioneindb " & strsql & ex.ToString())
-            BravoId = ""
+            BravoId = 0
+        Finally
+            objConnection.Close()
         End Try
     End Function
 
@@ -406,21 +402,21 @@ Module Bravo
 
             If reader.HasRows Then
                 While reader.Read
-                    testoRitorno = reader(0)
+                    testoRitorno = Convert.ToString(reader(0), Globalization.CultureInfo.InvariantCulture)
                 End While
 
             End If
 
             reader.Close()
             objConnection.Close()
-            ' Val accepts only "." as the decimal separator. The text came from a
-            ' culture-dependent conversion of the value, so under a comma culture "12,5" reads as
-            ' 12.
+            ' Val accepts only "." as the decimal separator, which the invariant text above uses.
             BravoUltimoCostoArt = Val(testoRitorno)
 
         Catch ex As ArgumentException
             MsgBox("Errore in leggidescrizioneindb " & strsql & ex.ToString())
-            BravoUltimoCostoArt = ""
+            BravoUltimoCostoArt = 0
+        Finally
+            objConnection.Close()
         End Try
     End Function
 
