@@ -228,7 +228,7 @@ Module FenSql
         Catch ex As ArgumentException
 
             MsgBox("Errore in leggidescrizioneindb " & strsql & ex.ToString)
-            Return ""
+            Return 0
         End Try
     End Function
 
@@ -275,7 +275,7 @@ Module FenSql
         Catch ex As ArgumentException
 
             MsgBox("Errore in verifica esistenza anagrafe cliente " & ex.ToString)
-            Return "-ERR"
+            Return -1
         End Try
     End Function
     ''' <summary>
@@ -294,8 +294,9 @@ Module FenSql
         Dim AppoInt As Integer = 0
 
         ' The LIKE pattern takes every address code that starts with Anacodice. The loop keeps
-        ' only the last row, which is the highest code in text order.
-        sql = "select codice from AnagrafeSedi where codice like @codice order by codice"
+        ' only the last row, which is the highest code: shorter codes sort first, so _10 comes
+        ' after _9.
+        sql = "select codice from AnagrafeSedi where codice like @codice order by len(codice), codice"
 
         Try
             o.Open()
@@ -371,6 +372,8 @@ Module FenSql
             MsgBox(excpt.Message)
             Foo = False
             Return Foo
+        Finally
+            Sqlconn.Close()
         End Try
     End Function
     Public Function fwLeggiultimoOrdinescritto(docAnno As Long, progressivo As Long, tipodocumento As Long) As Long
@@ -386,8 +389,8 @@ Module FenSql
             strsql = "select Serial from ordiniimpegni where tipodocumento=" & tipodocumento & " and DocAnno=" & docAnno & " and docprogressivo=" & progressivo
         End If
 
-        ' The text answer is converted to the Long return type here.
-        Return FWLeggidescrizioneindb(strsql)
+        ' Val turns the text answer into the Long return type; no such document ("") gives 0.
+        Return Val(FWLeggidescrizioneindb(strsql))
 
 
     End Function
@@ -485,6 +488,8 @@ Module FenSql
             MsgBox(excpt.Message)
             Foo = False
             Return Foo
+        Finally
+            Sqlconn.Close()
         End Try
     End Function
     ''' <summary>
@@ -529,7 +534,7 @@ Module FenSql
                 .Add("@pagamento", SqlDbType.Int).Value = Pagamento
                 .Add("@magazzino", SqlDbType.Int).Value = magazzino
                 .Add("@listino", SqlDbType.Int).Value = listino
-                .Add("@cambio", SqlDbType.Int).Value = cambio
+                .Add("@cambio", SqlDbType.Real).Value = cambio
                 .Add("@valuta", SqlDbType.Int).Value = valuta
                 .Add("@Dataevasione", SqlDbType.DateTime).Value = dataevasione
                 .Add("@preventivo", SqlDbType.Int).Value = preventivo
@@ -566,6 +571,8 @@ Module FenSql
             MsgBox(excpt.Message & " in scriviTestaOrdine ")
             Foo = False
             Return Foo
+        Finally
+            Sqlconn.Close()
         End Try
     End Function
     ''' <summary>
@@ -629,6 +636,8 @@ Module FenSql
             MsgBox(excpt.Message & " in scrivirigheOrdine ")
             Foo = False
             Return Foo
+        Finally
+            Sqlconn.Close()
         End Try
     End Function
     ''' <summary>
@@ -659,6 +668,8 @@ Module FenSql
             MsgBox(excpt.Message & " in scrivirigheOrdine ")
             Foo = False
             Return Foo
+        Finally
+            Sqlconn.Close()
         End Try
     End Function
     ''' <summary>
@@ -685,6 +696,7 @@ Module FenSql
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
             Foo = True
+            Sqlconn.Close()
             Return Foo
         Catch excpt As SqlException
             MsgBox(excpt.Message)
@@ -747,6 +759,7 @@ Module FenSql
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
             Foo = True
+            Sqlconn.Close()
             Return Foo
         Catch excpt As SqlException
             MsgBox(excpt.Message)
@@ -847,6 +860,8 @@ Module FenSql
             MsgBox(excpt.Message & " in scriviOrdine_riepilogo ")
             Foo = False
             Return Foo
+        Finally
+            Sqlconn.Close()
         End Try
     End Function
 
