@@ -793,11 +793,10 @@ Public Class FrmBravoExport
                 If Qta3 > 0 Then
                     C_unmisura = "CT"
                     Qta = Qta / Qta3
+                    qtatemp = qtatemp / Qta3
                 End If
             End If
 
-            ' Only Qta is converted. qtatemp (QtaCons) is passed in the source unit, even when the
-            ' line was switched to CT above.
             If bravo2020.Bravo2020ScriviOrdineRighe(C_operazione, DUET_StepRifDoc, c_riga, c_articolo, c_num_doc, DataConsegna, DataConsegna, C_unmisura, Qta, qtatemp, FlagANN) = False Then
                 MsgBox("Scrittura " + DUET_StepRifDoc + " non riuscita ")
             Else
