@@ -91,10 +91,10 @@ Public Class FrmDreamWEB_Ricevi
         End If
         LeggiCredenzialiDRWEB(lbldatabaseDream.Text)
         ' The path check ignores case. For a matching path the credentials read by
-        ' LeggiCredenzialiDRWEB are replaced.
+        ' LeggiCredenzialiDRWEB are replaced by those of the settings.
         If InStr(lbldatabaseDream.Text.ToUpper, "ZENREREL") <> 0 Then
-            druser = "<DRWEB_USER>"
-            drpwd = "<DRWEB_PASSWORD>"
+            druser = ZenreRelUser
+            drpwd = ZenreRelPassword
         End If
         ' Or evaluates every operand, so druser, drpwd and drdeposito must not be Nothing here.
         ' Any missing value ends the application.
@@ -145,8 +145,8 @@ Public Class FrmDreamWEB_Ricevi
         Dim Index As Long = 0
         Dim Totale As Long = 0
         Dim WAzione As String = ""
+        Dim fileWriter As StreamWriter = Nothing
         Try
-            Dim fileWriter As StreamWriter
             ' False truncates the file. It is opened before the query, so a failed query leaves
             ' the CSV empty.
             fileWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
@@ -154,7 +154,7 @@ Public Class FrmDreamWEB_Ricevi
             Totale = tabSQL.Rows.Count
             pbar.Minimum = 0
             pbar.Maximum = Totale
-            Dim stringaConnessioneAccess As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>;"
+            Dim stringaConnessioneAccess As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=" + AccessPassword + ";"
             Dim connAcc As OleDbConnection = New OleDbConnection(stringaConnessioneAccess)
             connAcc.Open()
             Try
@@ -258,6 +258,7 @@ Public Class FrmDreamWEB_Ricevi
             End Try
         Catch ex As Exception
             MsgBox("Errore !" & ex.ToString & " in " & ex.StackTrace)
+            If fileWriter IsNot Nothing Then fileWriter.Close()
         End Try
     End Sub
 
@@ -282,8 +283,8 @@ Public Class FrmDreamWEB_Ricevi
         Dim wSQL As String = "Select  codart,desart, codean, unmis, aliva, catmerce, ragsta, note, marca, prezzo1,  prezzo2,  prezzo3,  prezzo4,  prezzo5,  prezzo6,  prezzo7,  prezzo8,  prezzo9 ,  RifADR, Id_CODART, Flg_AttivoWEB , Flg_Disattivato, DATAINSVAR, ultimocosto, dataultcar, fornitore from ARTICOLI where desart > '0'  order by codart"
         Dim totEstratto As Long = 0
         Dim WAzione As String = ""
+        Dim fileWriter As StreamWriter = Nothing
         Try
-            Dim fileWriter As StreamWriter
             fileWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
 
             tabSQL = Module1.EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
@@ -291,7 +292,7 @@ Public Class FrmDreamWEB_Ricevi
             pbar.Minimum = 0
             pbar.Maximum = totEstratto
 
-            Dim stringaConnessioneAccess As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>;"
+            Dim stringaConnessioneAccess As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=" + AccessPassword + ";"
             Dim connAcc As OleDbConnection = New OleDbConnection(stringaConnessioneAccess)
             connAcc.Open()
             Try
@@ -306,20 +307,18 @@ Public Class FrmDreamWEB_Ricevi
                     ragsta = row.Item("ragsta").ToString
                     catmerce = row.Item("catmerce").ToString
                     RifADR = row.Item("RIFADR").ToString
-                    ' Unlike DATAINSVAR and the two flags, the prices, note and MARCA are not
-                    ' tested for DBNull. A NULL raises an exception that ends the loop for all
-                    ' remaining articles.
-                    prezzo1 = row.Item("prezzo1")
-                    prezzo2 = row.Item("prezzo2")
-                    prezzo3 = row.Item("prezzo3")
-                    prezzo4 = row.Item("prezzo4")
-                    prezzo5 = row.Item("prezzo5")
-                    prezzo6 = row.Item("prezzo6")
-                    prezzo7 = row.Item("prezzo7")
-                    prezzo8 = row.Item("prezzo8")
-                    prezzo9 = row.Item("prezzo9")
-                    note = row.Item("note")
-                    marca = row.Item("MARCA")
+                    ' A NULL price is written as 0, a NULL note or MARCA as empty text.
+                    prezzo1 = If(IsDBNull(row.Item("prezzo1")), 0, row.Item("prezzo1"))
+                    prezzo2 = If(IsDBNull(row.Item("prezzo2")), 0, row.Item("prezzo2"))
+                    prezzo3 = If(IsDBNull(row.Item("prezzo3")), 0, row.Item("prezzo3"))
+                    prezzo4 = If(IsDBNull(row.Item("prezzo4")), 0, row.Item("prezzo4"))
+                    prezzo5 = If(IsDBNull(row.Item("prezzo5")), 0, row.Item("prezzo5"))
+                    prezzo6 = If(IsDBNull(row.Item("prezzo6")), 0, row.Item("prezzo6"))
+                    prezzo7 = If(IsDBNull(row.Item("prezzo7")), 0, row.Item("prezzo7"))
+                    prezzo8 = If(IsDBNull(row.Item("prezzo8")), 0, row.Item("prezzo8"))
+                    prezzo9 = If(IsDBNull(row.Item("prezzo9")), 0, row.Item("prezzo9"))
+                    note = row.Item("note").ToString
+                    marca = row.Item("MARCA").ToString
 
                     FlgTipoProm = 0
                     AnnotaProdotto = ""
@@ -353,9 +352,10 @@ Public Class FrmDreamWEB_Ricevi
                     If Access_EsisteCodice(connAcc, "Select codart from articoli where codart=@codice", codart) Then
                         WAzione = "U"
                     End If
-                    ' A False result is not reported, so a failed article write is skipped
-                    ' silently.
+                    ' A failed article write is reported, as the tables' writes are, and the
+                    ' next article follows.
                     If Not Access_ScriviArticolo(connAcc, WAzione, codart, desart, unmis, aliva, catmerce, codean, ragsta, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, If(IsDBNull(row.Item("ultimocosto")), 0, row.Item("ultimocosto")), row.Item("dataultcar").ToString, DataInsVar, row.Item("fornitore").ToString, hideShowcase, Disattivato) Then
+                        MsgBox("errore scrivendo " + codart)
                     End If
 
                     pbar.Value = Index
@@ -372,6 +372,7 @@ Public Class FrmDreamWEB_Ricevi
             End Try
         Catch ex As Exception
             MsgBox("Errore !" & ex.ToString & " in " & ex.StackTrace)
+            If fileWriter IsNot Nothing Then fileWriter.Close()
         End Try
     End Sub
 
@@ -387,15 +388,15 @@ Public Class FrmDreamWEB_Ricevi
         Dim wSQL As String = "Select  * from ARTFORN  order by codart"
         Dim totEstratto As Long = 0
         Dim WAzione As String = ""
+        Dim fileWriter As StreamWriter = Nothing
         Try
-            Dim fileWriter As StreamWriter
             fileWriter = My.Computer.FileSystem.OpenTextFileWriter(filecsv, False)
             tabSQL = Module1.EstraiDatiTabella(dichiarazioni.Fwstrconn, wSQL)
             totEstratto = tabSQL.Rows.Count
             pbar.Minimum = 0
             pbar.Maximum = totEstratto
 
-            Dim stringaConnessioneAccess As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>;"
+            Dim stringaConnessioneAccess As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + lbldatabaseDream.Text + "; Jet OLEDB:Database Password=" + AccessPassword + ";"
             Dim connAcc As OleDbConnection = New OleDbConnection(stringaConnessioneAccess)
             connAcc.Open()
             Try
@@ -409,6 +410,7 @@ Public Class FrmDreamWEB_Ricevi
                     fileWriter.WriteLine(riga)
                     WAzione = "I"
                     If Not Access_ScriviArtforn(connAcc, WAzione, codart, barcode, codconto) Then
+                        MsgBox("errore scrivendo " + codart)
                     End If
                     pbar.Value = Index
                     pbar.ResetText()
@@ -422,6 +424,7 @@ Public Class FrmDreamWEB_Ricevi
             End Try
         Catch ex As Exception
             MsgBox("Errore !" & ex.ToString & " in " & ex.StackTrace)
+            If fileWriter IsNot Nothing Then fileWriter.Close()
         End Try
     End Sub
 

@@ -58,7 +58,7 @@ Public Class FrmRistoWeb
     End Sub
     Private Sub inviaDati()
 
-        Dim ora_start = My.Computer.Clock.LocalTime.TimeOfDay
+        Dim ora_start = My.Computer.Clock.LocalTime
         Cursor.Current = Cursors.WaitCursor
         ' Articles are only updated or inserted, never deleted, while categories, rooms and tables
         ' are emptied and rebuilt on every run.
@@ -66,10 +66,9 @@ Public Class FrmRistoWeb
         AggiornaCatmerce()
         AggiornaSale()
         AggiornaTavoli()
-        Dim ora_end = My.Computer.Clock.LocalTime.TimeOfDay
+        Dim ora_end = My.Computer.Clock.LocalTime
         Cursor.Current = Cursors.Default
-        ' Both times are times of day. A run that crosses midnight gives a negative span, e.g.
-        ' 23:59:00 to 00:01:00 yields -23:58:00.
+        ' Both are full date and time, so a run that crosses midnight gives its true span.
         Dim ora_diff = ora_end - ora_start
 
         Me.Cursor = Cursors.Default

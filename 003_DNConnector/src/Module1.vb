@@ -118,7 +118,7 @@ Module Module1
 
         Dim ris As Integer = 0
         Dim path As String
-        Dim sr As StreamReader
+        Dim sr As StreamReader = Nothing
         Dim line As String
         Dim cont As Integer
         Dim ps As Integer
@@ -137,8 +137,8 @@ Module Module1
                 line = sr.ReadLine
                 cont = cont + 1
                 ps = InStr(line, "=")
-                ' Every line needs "=" and "/"; a line without "=" makes Substring throw, and only
-                ' FileLoadException is caught.
+                ' Every line needs "=" and "/"; a line without "=" makes Substring throw, which the
+                ' Catch below reports, as it does a missing file.
                 tabnaz = line.Substring(0, ps - 1).ToUpper
                 ps1 = InStr(line, "/")
                 naz = line.Substring(ps1)
@@ -151,9 +151,11 @@ Module Module1
                     Exit While
                 End If
             End While
-        Catch ex As FileLoadException
+        Catch ex As Exception
             MsgBox("Errore nel ciclo di lettura del file di configurazione " & path)
             End
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
 
         Return ris
@@ -175,7 +177,7 @@ Module Module1
     Public Function LetturaOrdinenumero(numord As Long, modo As String) As DataTable
 
         Dim strConn As String = ECstrConn
-        Dim conn As New SqlConnection(strConn)
+        Using conn As New SqlConnection(strConn)
         Dim strsql As String = ""
 
         Select Case modo
@@ -189,19 +191,21 @@ Module Module1
         End Select
 
         Dim comando As New SqlCommand(strsql, conn)
-        ' There is no Try here, so connection and SQL errors reach the caller.
+        ' There is no Try here, so connection and SQL errors reach the caller; Using closes the
+        ' connection on the way.
         conn.Open()
         Dim da As New SqlDataAdapter(comando)
         Dim ds As New DataSet()
         da.Fill(ds, strsql)
         conn.Close()
         LetturaOrdinenumero = ds.Tables(0)
+        End Using
 
     End Function
     Public Function LetturaOrdineTestata(numord As Long) As DataTable
 
         Dim strConn As String = ECstrConn
-        Dim conn As New SqlConnection(strConn)
+        Using conn As New SqlConnection(strConn)
         Dim strsql As String
 
         strsql = "SELECT  * FROM ORDINE  WHERE id=" & numord
@@ -213,6 +217,7 @@ Module Module1
         da.Fill(ds, strsql)
         conn.Close()
         LetturaOrdineTestata = ds.Tables(0)
+        End Using
     End Function
     Public Function ConvertToASCIIUsingRegex(inputValue As String) As String
         ' Every character above U+007F is dropped, so "Caffè" becomes "Caff". Nothing throws
@@ -222,7 +227,7 @@ Module Module1
     Public Function LetturaOrdineArticoli(numord As Long) As DataTable
 
         Dim strConn As String = ECstrConn
-        Dim conn As New SqlConnection(strConn)
+        Using conn As New SqlConnection(strConn)
         Dim strsql As String = ""
 
         strsql = "SELECT * from LINEAORDINE Where ordine_id=" & numord & " order by id"
@@ -234,6 +239,7 @@ Module Module1
         da.Fill(ds, strsql)
         conn.Close()
         LetturaOrdineArticoli = ds.Tables(0)
+        End Using
 
     End Function
     ''' <summary>

@@ -741,7 +741,7 @@ UscitaImmediata:
                 scmd.Parameters.Add("@Datainsvar", SqlDbType.Date).Value = dateconvertite
                 scmd.Parameters.Add("@Fornitore", SqlDbType.NVarChar).Value = fornitore
                 scmd.Parameters.Add("@flg_attivoweb", SqlDbType.Real).Value = flg_attivoweb
-                scmd.Parameters.Add("@IDcodart", SqlDbType.Real).Value = IDcodart
+                scmd.Parameters.Add("@IDcodart", SqlDbType.BigInt).Value = IDcodart
                 scmd.Parameters.Add("@pezcon", SqlDbType.Int).Value = Pezcon
                 scmd.Parameters.Add("@pezban", SqlDbType.Int).Value = pezban
 
@@ -1214,7 +1214,7 @@ UscitaImmediata:
 
             myres = True
             Return myres
-        Catch ex As Data.SqlClient.SqlException
+        Catch ex As Exception
             MsgBox(NomeTabella & " " & ex.Message & " Modo = " & Modo & " Codice = " & Codice)
             myres = False
             Return myres
@@ -1256,7 +1256,7 @@ UscitaImmediata:
 
             myres = True
             Return myres
-        Catch ex As Data.SqlClient.SqlException
+        Catch ex As Exception
             MsgBox(NomeTabella & " " & ex.Message & " Modo = " & Modo & " Codice = " & Codice)
             myres = False
             Return myres
@@ -1328,7 +1328,7 @@ UscitaImmediata:
 
             myres = True
             Return myres
-        Catch ex As Data.SqlClient.SqlException
+        Catch ex As Exception
             MsgBox(NomeTabella & " " & ex.Message & " Modo = " & Modo & " Codice = " & Codice)
             myres = False
             Return myres
@@ -1481,7 +1481,7 @@ UscitaImmediata:
 
             myres = True
             Return myres
-        Catch ex As Data.SqlClient.SqlException
+        Catch ex As Exception
             MsgBox(NomeTabella & " " & ex.Message & " Modo = " & Modo & " Codice = " & Codice)
             myres = False
             Return myres
@@ -1524,7 +1524,7 @@ UscitaImmediata:
                     " @PREZZOIVATO ,@TIPOINCASSO ,@INCASSO ,@IDORDLAV ,@FLAGVER ,@ORE ,@MIN ,@RIFDOC)"
 
         Else
-            strsql = "UPDATE ARTICOLI SET  DATREG=@DATREG ,CODMOV=@CODMOV ,CODMAG=@CODMAG ,CLFR=@CLFR ,CODCF=@CODCF ,NUMDOC=@NUMDOC," &
+            strsql = "UPDATE MOVMAG SET  DATREG=@DATREG ,CODMOV=@CODMOV ,CODMAG=@CODMAG ,CLFR=@CLFR ,CODCF=@CODCF ,NUMDOC=@NUMDOC," &
                         "DATDOC=@DATDOC ,CODART=@CODART ,DESART=@DESART ,SEGNO=@SEGNO ,NUMLIS=@NUMLIS ,QUANTI=@QUANTI," &
                         "COSTOUN=@COSTOUN ,COSTOAG=@COSTOAG, " &
                         " SCONTO=@SCONTO, SCONTO2=@SCONTO2, SCONTO3=@SCONTO3," &
@@ -1860,8 +1860,10 @@ UscitaImmediata:
             End Using
 
         Catch ex As Exception
-            indice = -1
             MsgBox("Errore " & ex.Message & " in  " & ex.Source & " riga= " & indice.ToString)
+            indice = -1
+            ' The list is then partial: the run is marked as failed.
+            dichiarazioni.Verificatierrori = True
 
         End Try
 

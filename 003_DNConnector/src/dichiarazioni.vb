@@ -14,6 +14,10 @@ Module dichiarazioni
     Public FtpServer As String = ConfigurationSettings.AppSettings("FtpServer")
     Public FtpUser As String = ConfigurationSettings.AppSettings("FtpUser")
     Public FtpPassword As String = ConfigurationSettings.AppSettings("FtpPassword")
+    ' Web credentials for a ZenreRel company file, and the password of the Access file, as RICEVI uses them.
+    Public ZenreRelUser As String = ConfigurationSettings.AppSettings("ZenreRelUser")
+    Public ZenreRelPassword As String = ConfigurationSettings.AppSettings("ZenreRelPassword")
+    Public AccessPassword As String = ConfigurationSettings.AppSettings("AccessPassword")
 
     Public Fwstrconn As String
     Public Nomefilelog As String

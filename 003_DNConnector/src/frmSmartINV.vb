@@ -43,9 +43,13 @@ Public Class frmSmartINV
             tabellaSdoc = Module1.EstraiDatiTabella(SDoc_Conn, sql)
             dbgrid1.DataSource = tabellaSdoc
         End If
-        ' Requires at least one reading; an empty list throws.
-        lblchiave.Text = dbgrid1.Item(0, 0).Value.ToString
-        SMdoc_VistaDettaglioLettura(lblchiave.Text)
+        If dbgrid1.Rows.Count > 0 Then
+            lblchiave.Text = dbgrid1.Item(0, 0).Value.ToString
+            SMdoc_VistaDettaglioLettura(lblchiave.Text)
+        Else
+            lblchiave.Text = ""
+            DbGrid2.DataSource = Nothing
+        End If
     End Sub
     Private Sub SMdoc_VistaDettaglioLettura(ByVal chiave)
         Dim sql As String
@@ -68,13 +72,15 @@ Public Class frmSmartINV
         End If
     End Sub
     Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles cmdDelete.Click
-        If MsgBox("Confermi eliminazione della lettura selzionata?", MsgBoxStyle.YesNo, "Attenzione!") = vbYes Then
+        If MsgBox("Confermi eliminazione della lettura selzionata?", MsgBoxStyle.YesNo, "Attenzione!") = vbYes AndAlso dbgrid1.CurrentCell IsNot Nothing Then
             Dim chiave As String = dbgrid1.Item(0, dbgrid1.CurrentCell.RowIndex).Value.ToString
             FWEseguiQuerySql(SDoc_Conn, "Delete from letture where chiave='" + Replace(chiave, "'", "''") + "'")
             SMdoc_VistaLetture()
         End If
     End Sub
     Private Sub dbgrid1_SelectionChanged(sender As Object, e As EventArgs) Handles dbgrid1.SelectionChanged
+        ' CurrentCell is Nothing while the grid is empty or rebinding.
+        If dbgrid1.CurrentCell Is Nothing Then Exit Sub
         lblchiave.Text = dbgrid1.Item(0, dbgrid1.CurrentCell.RowIndex).Value.ToString
         lbldata.Text = dbgrid1.Item(1, dbgrid1.CurrentCell.RowIndex).Value.ToString
         SMdoc_VistaDettaglioLettura(lblchiave.Text)

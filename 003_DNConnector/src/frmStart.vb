@@ -61,7 +61,7 @@ Public Class frmStart
                 frmSmartdoc_lettura.ShowDialog()
                 Exit Sub
             Case "SMARTDOC_D"
-                If comando.Substring(0, Len("SMARTDOC_D")) = "SMARTDOC_D" Then
+                If comando.Substring(0, Len("SMARTDOC_D")) = "SMARTDOC_D" AndAlso InStr(comando, "=") > 0 Then
                     k = InStr(comando, "=")
                     chiave = Mid(comando, k + 1)
                     FWEseguiQuerySql(SDoc_Conn, "Delete from letture where chiave='" & chiave.Replace("'", "''") & "'")

@@ -845,6 +845,10 @@ Public Class frmSelnoto
         Dim listAna As New List(Of partite)
         Dim numeropartite As Integer
         LeggiPartite = True
+        ' The shared flag may already hold the errors of the articles sent before: they are set
+        ' aside, so that only this function's errors make it return False.
+        Dim erroriPrima As Boolean = Dichiarazioni.Verificatierrori
+        Dichiarazioni.Verificatierrori = False
 
 
         ' One row per item, keyed by year, progressive number and account. Saldo is debit minus
@@ -909,6 +913,7 @@ Public Class frmSelnoto
             If Dichiarazioni.Verificatierrori = True Then
                 LeggiPartite = False
             End If
+            Dichiarazioni.Verificatierrori = Dichiarazioni.Verificatierrori Or erroriPrima
 
 
         End Using

@@ -68,6 +68,26 @@ Public Class SelnoToTests
         End Using
     End Sub
 
+    ' An article the server refuses marks the run as failed (the window stays open), but the open
+    ' items, all written, still flag their customers.
+    <Fact>
+    Public Sub AutoWithARefusedArticleStillFlagsTheCustomersOfItsOpenItems()
+        Using sql As New SqlStandIn, run As New ProgramRun(ProgramRun.BuiltFolder("003_DNConnector"), "DNConnector.exe")
+            Dim db = Start(run, sql, "CYBENIA", Partite & "INSERT INTO articoli (codart, desart, Flg_Disattivato) VALUES ('A1', 'Vite', 0);")
+            sql.Execute(db, "INSERT INTO Piacon (mastro, rifconto, CodiceinPantawin) VALUES ('0201', '02010001', '0')")
+            ProgramRun.Tool("sqlite3", """" & Path.Combine(sql.Folder, db & ".db") & """ ""CREATE TRIGGER rifiuta BEFORE INSERT ON Articoli BEGIN SELECT RAISE(ABORT, 'rifiutato'); END;""")
+            run.Start("SELNOTO_AUTO")
+            Dim flag = ""
+            For i = 1 To 60
+                flag = sql.Query(db, "SELECT CodiceinPantawin FROM Piacon WHERE rifconto = '02010001'").Rows(0)(0).ToString()
+                If flag = "1" Then Exit For
+                Threading.Thread.Sleep(500)
+            Next
+            Assert.Equal("1", flag)
+            Assert.False(run.Proc.HasExited)
+        End Using
+    End Sub
+
     ' SELNOTO_S: the Agenti button sends the agents with a user name and a password (Targa ADMIN:
     ' administrator); for AMARETTI they also get its ApplicationID.
     <Fact>

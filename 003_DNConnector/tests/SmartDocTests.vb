@@ -76,6 +76,21 @@ Public Class SmartDocTests
         End Using
     End Sub
 
+    ' Deleting the only inventory reading leaves the window open on an empty list.
+    <Fact>
+    Public Sub DeletingTheOnlyInventoryReadingKeepsTheWindow()
+        Using sql As New SqlStandIn, r = Run(sql)
+            sql.CreateDatabase("SmartDoc")
+            sql.Execute("SmartDoc", Readings.Replace("DOC20261210", "INV20261210"))
+            r.Start("SMARTINV")
+            ClickAt(r, r.WaitWindow("^Smart INV$"), 50, 350, 1221, 552)
+            Assert.Contains("Confermi eliminazione", r.Answer("^Attenzione!$"))
+            Thread.Sleep(1000)
+            r.WaitWindow("^Smart INV$", 5)
+            Assert.Equal("DOC20261201090000 DOC20261205090000", Keys(sql))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SmartdocDDeletesTheReadingOfItsKey()
         Using sql As New SqlStandIn, r = Run(sql)
@@ -84,6 +99,19 @@ Public Class SmartDocTests
             r.Start("SMARTDOC_D=DOC20261201090000")
             r.WaitWindow("^Dr-Connector Start$")
             Assert.Equal("DOC20261205090000 DOC20261210100000", Keys(sql))
+        End Using
+    End Sub
+
+    ' Without a key there is nothing to delete: a reading whose key is the keyword itself stays.
+    <Fact>
+    Public Sub SmartdocDWithoutAKeySaysSoAndDeletesNothing()
+        Using sql As New SqlStandIn, r = Run(sql)
+            sql.CreateDatabase("SmartDoc")
+            sql.Execute("SmartDoc", Readings.Replace("DOC20261210100000", "SMARTDOC_D"))
+            r.Start("SMARTDOC_D")
+            Assert.Contains("Nessun parametro valido ricevuto", r.Answer("^DNConnector$"))
+            Assert.True(r.WaitExit())
+            Assert.Equal("DOC20261201090000 DOC20261205090000 SMARTDOC_D", Keys(sql))
         End Using
     End Sub
 

@@ -44,6 +44,7 @@ Public Class WebSyncTests
             sql.Execute("ZenreRel", "insert into Catmerce values ('C1','Pizze web'),('C7','Dolci');" &
                 "insert into Articoli (codart,desart,codean,unmis,aliva,catmerce,ragsta,note,marca,prezzo1,prezzo2,prezzo3,prezzo4,prezzo5,prezzo6,prezzo7,prezzo8,prezzo9,ID_codart,ultimocosto,fornitore) " &
                 "values ('A1','Pizza web','800','PZ','22','C1','R1','n','M',8,0,0,0,0,0,0,0,0,11,2.25,'F9');" &
+                "insert into Articoli (codart,desart,ID_codart) values ('B2','Birra web',12);" &
                 "insert into ARTFORN values ('A1','BC1','0104001');" &
                 "insert into MOVMAG (DATREG,CODMOV,CODMAG,CODCF,NUMDOC,DATDOC,CODART,DESART,SEGNO,QUANTI,COSTOUN,SCONTO,SCONTO2,SCONTO3,TOTALE,RIFDOC,ORE,MIN,DEPCREAZIONE) " &
                 "values ('2026-12-01','CAMAG','02','','7','2026-12-01','A1','Pizza',1,3,2,0,0,0,6,'R',0,0,'01')")
@@ -57,7 +58,9 @@ Public Class WebSyncTests
 
             Assert.Equal("C1|Pizze web" & vbLf & "C7|Dolci", AccessFile.Query(az, "select * from [Categorie Merceologiche] order by codice"))
             Assert.Equal({"C7;Dolci", "C1;Pizze web"}, File.ReadAllLines(Path.Combine(run.WorkDir, "c:\dream2000\DRWEB_catmerce.csv")))
-            Assert.Equal("Pizza web|8.0|2.25|F9", AccessFile.Query(az, "select desart, prezzo1, ultimocosto, codultf from articoli"))
+            Assert.Equal("Pizza web|8.0|2.25|F9", AccessFile.Query(az, "select desart, prezzo1, ultimocosto, codultf from articoli where codart='A1'"))
+            ' An article with no prices, note or brand comes too, its prices 0.
+            Assert.Equal("Birra web|0.0", AccessFile.Query(az, "select desart, prezzo1 from articoli where codart='B2'"))
             Assert.Equal("A1|BC1|0104001" & vbLf & "CLI|X5|0104005", AccessFile.Query(az, "select codartf, [Codice per Fornitore], [Codice Forn] from Artforn order by codartf"))
             Assert.Equal("VEN|01|-1" & vbLf & "CAMAG|01|1", AccessFile.Query(az, "select CODMOV, CODMAG, SEGNO from MOVMAG order by NUMREG"))
             Dim sent = sql.Query("ZenreRel", "select CODMOV, CODMAG, DEPCREAZIONE from MOVMAG where CODMOV='VEN'").Rows
