@@ -231,6 +231,7 @@ Module bravo2020
             comm.ExecuteNonQuery()
 
 
+            conn.Close()
             Return True
         Catch ex As Exception
             ' The state test is needed because the failure can come from Open itself, in which
@@ -238,8 +239,6 @@ Module bravo2020
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella" & table & " Modo= " & modo, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -265,13 +264,12 @@ Module bravo2020
             comm.ExecuteNonQuery()
 
 
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella" & table & " Modo= " & modo, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -346,13 +344,12 @@ Module bravo2020
             comm.ExecuteNonQuery()
 
 
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE02_Itemcategories ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -383,13 +380,12 @@ Module bravo2020
             comm.ExecuteNonQuery()
 
 
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE02_Itemcategories ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -419,6 +415,7 @@ Module bravo2020
 
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
@@ -426,8 +423,6 @@ Module bravo2020
             ' failed.
             MessageBox.Show(ex.Message, table & " Modo = " & modo & " Chiave = " & IdERP, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
     End Function
     ''' <summary>
@@ -458,13 +453,12 @@ Module bravo2020
             comm.Parameters.AddWithValue("@NUMISCRIZIONE", NUMISCRIZIONE)
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, table & " Modo = " & modo & " Chiave = " & IdERP, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
     End Function
     ''' <summary>
@@ -491,13 +485,12 @@ Module bravo2020
             comm.Parameters.AddWithValue("@Disabilitato", disabilitato)
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, table & " Modo = " & modo & " Chiave = " & Codice, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
     End Function
     Public Function Bravo2020ScriviBDE_02_ItemCategories(ByVal modo As String, ByVal IdERP As String, ByVal Name As String, ByVal Description As String, ByVal IdERPItemMacroCategory As Long) As Boolean
@@ -519,13 +512,12 @@ Module bravo2020
             comm.Parameters.AddWithValue("@IdERPItemMacroCategory", IdERPItemMacroCategory)
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE02_Itemcategories ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -546,13 +538,12 @@ Module bravo2020
             comm.Parameters.AddWithValue("@IdERPUnitOfMeasureCompared", IdERPUnitOfMeasureCompared)
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE05_UoMComparation ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -577,13 +568,12 @@ Module bravo2020
 
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE11_ItemUOMComparations ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -606,13 +596,12 @@ Module bravo2020
 
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE12_ItemsCosts ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
 
     End Function
@@ -645,13 +634,12 @@ Module bravo2020
 
             conn.Open()
             comm.ExecuteNonQuery()
+            conn.Close()
             Return True
         Catch ex As Exception
             If conn.State = ConnectionState.Open Then conn.Close()
             MessageBox.Show(ex.Message, "Tabella  BDE13ItemsCosts ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
-        Finally
-            conn.Close()
         End Try
     End Function
     ''' <summary>
