@@ -7,8 +7,8 @@ Public Class Form1
         Dim myArgs As String() = Environment.GetCommandLineArgs()
         ' Index 0 is the executable path, so 3 entries means exactly the XML and the PDF.
         If myArgs.Length = 3 Then
-            Dim myFileXML As String = myArgs(1).ToString
-            Dim myPDF As String = myArgs(2).ToString
+            Dim myFileXML As String = myArgs(1)
+            Dim myPDF As String = myArgs(2)
             If IO.File.Exists(myFileXML) And IO.File.Exists(myPDF) Then
                 p7mXmlConverter.AggiungiAttach(myFileXML, myPDF)
             Else
