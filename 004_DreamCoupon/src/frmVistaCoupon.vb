@@ -31,7 +31,7 @@ Public Class FrmVistaCoupon
     Private Sub Estraidati()
 
         Dim sql As String
-        Dim condcliente As String = ""
+        Dim condscadenza As String = ""
         Dim condnome As String = ""
         Dim wherestring As String = " where "
         Dim dt As DataTable
@@ -46,16 +46,16 @@ Public Class FrmVistaCoupon
 
         If cmbTipo.SelectedIndex = 1 Then
             ' Coupons expiring today count as active; expired means strictly before today.
-            condcliente = String.Format(" {0} Coupon.DataScadenza >= datevalue('{1}')", wherestring, datasys)
+            condscadenza = String.Format(" {0} Coupon.DataScadenza >= datevalue('{1}')", wherestring, datasys)
         ElseIf cmbTipo.SelectedIndex = 2 Then
-            condcliente = String.Format(" {0} Coupon.DataScadenza < datevalue('{1}')", wherestring, datasys)
+            condscadenza = String.Format(" {0} Coupon.DataScadenza < datevalue('{1}')", wherestring, datasys)
         End If
 
 
 
-        ' condnome must come before condcliente because only the first condition may open with
+        ' condnome must come before condscadenza because only the first condition may open with
         ' "where".
-        sql = String.Format("SELECT Coupon.id, Coupon.Data, Coupon.CodCliente, piacon.Ragsoc as Nominativo ,  piacon.indirizzo, piacon.citta,   Coupon.DataScadenza, Coupon.DataRitiro, Coupon.Status FROM Coupon INNER JOIN piacon ON Coupon.CodCliente = piacon.RIFCONTO {0} {1}  order by Coupon.[DataScadenza], piacon.Ragsoc ", condnome, condcliente)
+        sql = String.Format("SELECT Coupon.id, Coupon.Data, Coupon.CodCliente, piacon.Ragsoc as Nominativo ,  piacon.indirizzo, piacon.citta,   Coupon.DataScadenza, Coupon.DataRitiro, Coupon.Status FROM Coupon INNER JOIN piacon ON Coupon.CodCliente = piacon.RIFCONTO {0} {1}  order by Coupon.[DataScadenza], piacon.Ragsoc ", condnome, condscadenza)
 
         dt = common.LeggiTabellaAccess(common.mydatabaseDream, sql)
         Me.Grid1.DataSource = dt
