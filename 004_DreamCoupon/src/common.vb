@@ -99,8 +99,8 @@ Module common
             objCommand.Parameters.AddWithValue("@Descrizione", Descrizione)
             objConnection.Open()
             If id = 0 Then
-                Dim Reader As Integer = objCommand.ExecuteScalar
-                Return Reader
+                Dim nuovoId As Integer = objCommand.ExecuteScalar
+                Return nuovoId
             Else
                 objCommand.ExecuteNonQuery()
                 Return id
@@ -373,11 +373,11 @@ Module common
         ' Funzione che restituisce il numero di giorni non lavorativi compresi tra due date'
         Dim giorni_non_lavorativi As Integer = 0
         Dim num As Integer
-        ' Both ends are counted. Sunday is 0 and Saturday 6, so a range from a Friday to the next
-        ' Monday gives 2. A start after the end gives 0.
+        ' Both ends are counted, so a range from a Friday to the next Monday gives 2. A start after
+        ' the end gives 0.
         Do While DataInizio <= DataFine
             num = DataInizio.DayOfWeek
-            If num = 0 Or num = 6 Then
+            If num = DayOfWeek.Sunday Or num = DayOfWeek.Saturday Then
                 giorni_non_lavorativi = giorni_non_lavorativi + 1
             End If
             DataInizio = DateAdd("d", 1, DataInizio)
@@ -425,15 +425,15 @@ Module common
         If a.Length = 5 And b.Length = 5 Then
             Dim inizio As TimeSpan = TimeSpan.Parse(a)
             Dim fine As TimeSpan = TimeSpan.Parse(b)
-            Dim node = fine.Subtract(inizio).TotalMinutes
-            CalcolaMinuti = node.ToString("n0")
+            Dim minuti = fine.Subtract(inizio).TotalMinutes
+            CalcolaMinuti = minuti.ToString("n0")
         End If
     End Function
     Public Function getinteger(ByVal keychar) As Boolean
         getinteger = True
-        ' Only digits 48 to 57 and backspace are accepted.
+        ' Only digits and backspace are accepted.
         If Asc(keychar) <> Keys.Back Then
-            If Asc(keychar) < 48 Or Asc(keychar) > 57 Then
+            If Asc(keychar) < Keys.D0 Or Asc(keychar) > Keys.D9 Then
                 getinteger = False
                 Exit Function
             End If
@@ -481,8 +481,7 @@ Module common
         ' A 10-character input loses its slashes. Any other separator keeps the length at 10, so
         ' the result is empty.
         If Len(d) = 10 Then
-            Dim s2 As String = Replace(d, "/", "")
-            d = s2
+            d = Replace(d, "/", "")
         End If
         ' Eight digits are read as ddMMyyyy and checked with Italian rules. The result is
         ' dd/MM/yyyy, or an empty string when invalid.
