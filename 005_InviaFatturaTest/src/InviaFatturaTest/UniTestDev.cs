@@ -25,11 +25,11 @@ namespace InviaFatturaTest
 
             hub = new SolutionDOC_Hub();
             hub.Url = url;
-            string a = hub.ContattoHub();
-            if (a != "0")
+            string risposta = hub.ContattoHub();
+            if (risposta != "0")
             {
-                File.WriteAllText(errortxt, a);
-                System.Windows.Forms.MessageBox.Show(a);
+                File.WriteAllText(errortxt, risposta);
+                System.Windows.Forms.MessageBox.Show(risposta);
                 Environment.Exit(1);
             }
         }
@@ -43,17 +43,15 @@ namespace InviaFatturaTest
         {
             try
             {
-                string a = hub.CheckClienteFatturaPA(codiceCliente, password);
-                if (a != "0")
+                string risposta = hub.CheckClienteFatturaPA(codiceCliente, password);
+                if (risposta != "0")
                 {
-                    File.WriteAllText(errortxt, a);
-                    System.Windows.Forms.MessageBox.Show(a);
+                    File.WriteAllText(errortxt, risposta);
+                    System.Windows.Forms.MessageBox.Show(risposta);
                     Environment.Exit(1);
                 }
 
-                string NomeFileZip = hub.GetNomeFileZipFatturaPA(codiceCliente, password);
-
-                return NomeFileZip;
+                return hub.GetNomeFileZipFatturaPA(codiceCliente, password);
             }
             catch (Exception e)
             {
@@ -95,17 +93,17 @@ namespace InviaFatturaTest
 
                     ufs.Position = bytesMoved;
 
-                    int flag;
+                    int bytesRead;
 
                     do
                     {
 
-                        flag = ufs.Read(chunk, 0, chunkSize);
-                        if (flag != chunk.Length)
+                        bytesRead = ufs.Read(chunk, 0, chunkSize);
+                        if (bytesRead != chunk.Length)
                         {
-                            chunkSize = flag;
-                            byte[] temp = new byte[flag];
-                            System.Array.Copy(chunk, temp, flag);
+                            chunkSize = bytesRead;
+                            byte[] temp = new byte[bytesRead];
+                            System.Array.Copy(chunk, temp, bytesRead);
                             chunk = temp;
                         }
                         if (chunk.Length == 0)
@@ -126,15 +124,14 @@ namespace InviaFatturaTest
                                 startTimeChunk = DateTime.Now;
                             else if (chunkSizeCheck == 1)
                             {
-                                int newBytesPerSecond = CalcAndGetChunkSize(chunkSize, startTimeChunk);
-                                chunkSize = newBytesPerSecond;
+                                chunkSize = CalcAndGetChunkSize(chunkSize, startTimeChunk);
                                 chunk = new byte[chunkSize];
                             }
-                            bytesMoved += flag;
+                            bytesMoved += bytesRead;
                         }
                         catch (Exception ex)
                         {
-                            ufs.Position = ufs.Position - flag;
+                            ufs.Position = ufs.Position - bytesRead;
                             if (deadletter++ < retryAttempts)
                             {
                                 continue;
@@ -147,7 +144,7 @@ namespace InviaFatturaTest
 
                         }
                         totalChunks++;
-                    } while (flag > 0);
+                    } while (bytesRead > 0);
 
                 }
 
@@ -201,11 +198,10 @@ namespace InviaFatturaTest
         {
             try
             {
-                long idsdiUltima = idsdi;
                 Auth auth = new Auth { CustomerCode = codiceCliente, Password = password };
                 ElectronicInvoiceOutcomeFilter filter = new ElectronicInvoiceOutcomeFilter
                 {
-                    IdSdi = idsdiUltima,
+                    IdSdi = idsdi,
                     DataFullOutcomes = true
                 };
                 ElectronicInvoiceOutcomeResponse result = hub.GetElectronicInvoiceOutcomes(auth, filter);
@@ -263,12 +259,11 @@ namespace InviaFatturaTest
         {
             try
             {
-                string Filename =  nomeFile;
                 Auth auth = new Auth { CustomerCode = codiceCliente, Password = password };
 
                 SendInvoice sendInvoice = new SendInvoice
                 {
-                    Filename = Filename,
+                    Filename = nomeFile,
                     ToSign = true,
                     paramInfo =
                     new Info
