@@ -207,7 +207,6 @@ Module Bravo
         Dim ritorno As Boolean
         strSql = "select IDERP from BM_CustomersSuppliers where IdErp=@codice"
         Try
-            Dim strConn As String = Fwstrconn
             Dim objConnection As New SqlConnection(Fwstrconn)
             Dim testoRitorno As String = ""
             objConnection.Open()
@@ -308,7 +307,6 @@ Module Bravo
         Dim strSql As String
         Dim ritorno As Boolean
         strSql = "select IdERP from BDE_10_Items where IdERP=@codice"
-        Dim strConn As String = Fwstrconn
         Dim objConnection As New SqlConnection(Fwstrconn)
         Dim testoRitorno As String = ""
         Try

@@ -16,13 +16,12 @@ Module FenSql
         Public Function FWLeggidescrizioneindb3(codart) As String
             Dim strsql As String = "select codice from articoli where codice=@codice"
             Try
-                Dim octx As String = Fwstrconn
-                Dim o As SqlConnection
+                Dim conn As SqlConnection
 
-                o = New SqlConnection(Fwstrconn)
+                conn = New SqlConnection(Fwstrconn)
                 Dim desc As String = ""
-                o.Open()
-                Dim cmd = New SqlCommand(strsql, o)
+                conn.Open()
+                Dim cmd = New SqlCommand(strsql, conn)
                 cmd.Parameters.AddWithValue("@codice", codart.ToString)
                 Dim sqlreader As SqlDataReader
                 sqlreader = cmd.ExecuteReader()
@@ -36,7 +35,7 @@ Module FenSql
                     End While
                 End If
                 sqlreader.Close()
-                o.Close()
+                conn.Close()
 
                 Return desc
             Catch ex As ArgumentException
@@ -51,13 +50,12 @@ Module FenSql
     Public Function FWLeggicodart(codart As String) As String
         Dim strsql As String = "select codice from articoli where codice=@codice"
         Try
-            Dim octx As String = Fwstrconn
-            Dim o As SqlConnection
+            Dim conn As SqlConnection
 
-            o = New SqlConnection(Fwstrconn)
+            conn = New SqlConnection(Fwstrconn)
             Dim desc As String = ""
-            o.Open()
-            Dim cmd = New SqlCommand(strsql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(strsql, conn)
             cmd.Parameters.AddWithValue("@codice", codart)
             Dim sqlreader As SqlDataReader
             sqlreader = cmd.ExecuteReader()
@@ -71,7 +69,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
 
             Return desc
         Catch ex As Exception
@@ -86,13 +84,12 @@ Module FenSql
     Public Function FWLeggidescrizioneindb2(codart As String) As String
         Dim strsql As String = "select codice from articoli where codice=@codice"
         Try
-            Dim octx As String = Fwstrconn
-            Dim o As SqlConnection
+            Dim conn As SqlConnection
 
-            o = New SqlConnection(Fwstrconn)
+            conn = New SqlConnection(Fwstrconn)
             Dim desc As String = ""
-            o.Open()
-            Dim cmd = New SqlCommand(strsql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(strsql, conn)
             cmd.Parameters.AddWithValue("@codice", codart)
             Dim sqlreader As SqlDataReader
             sqlreader = cmd.ExecuteReader()
@@ -106,7 +103,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
 
             Return desc
         Catch ex As Exception
@@ -118,7 +115,7 @@ Module FenSql
     Public Function FWEseguiQuerySql(ByVal Strconn As String, ByVal strsql As String) As Boolean
         'Eseguo la query senza leggere ritorno dei dati
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Strconn
 
         Dim Sqlcomm As New SqlCommand
@@ -129,7 +126,7 @@ Module FenSql
         Try
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Return Foo
+            Return esito
         Catch ex As ArgumentException
             MsgBox("Errore in FWEseguiQuerySql " & strsql & ex.ToString)
             Return False
@@ -171,13 +168,12 @@ Module FenSql
     ''' </summary>
     Public Function FWLeggidescrizioneindb(ByVal strsql As String) As String
         Try
-            Dim octx As String = Fwstrconn
-            Dim o As SqlConnection
+            Dim conn As SqlConnection
 
-            o = New SqlConnection(Fwstrconn)
+            conn = New SqlConnection(Fwstrconn)
             Dim desc As String = ""
-            o.Open()
-            Dim cmd = New SqlCommand(strsql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(strsql, conn)
             Dim sqlreader As SqlDataReader
             sqlreader = cmd.ExecuteReader()
             If sqlreader.HasRows Then
@@ -190,7 +186,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
 
             Return desc
         Catch ex As ArgumentException
@@ -203,15 +199,14 @@ Module FenSql
     ''' </summary>
     Public Function FWLeggiSerial(ByVal strsql As String) As Long
         '    Query su database per ritornare il codice 
-        Dim octx As String = Fwstrconn
-        Dim o As SqlConnection
-        o = New SqlConnection(octx)
+        Dim conn As SqlConnection
+        conn = New SqlConnection(Fwstrconn)
 
         Dim desc As String = ""
         Dim codice As Long = 0
         Try
-            o.Open()
-            Dim cmd = New SqlCommand(strsql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(strsql, conn)
             Dim sqlreader As SqlDataReader
             sqlreader = cmd.ExecuteReader()
             If sqlreader.HasRows Then
@@ -220,7 +215,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
             ' Val gives 0 for an empty string, so no rows gives 0. For text such as "123abc" it
             ' reads only the leading digits, giving 123.
             codice = Val(desc)
@@ -234,9 +229,8 @@ Module FenSql
 
     Public Function verificaAnagrafeEsiste(tipo As String, chiave As String) As Long
         '    Query su database per ritornare il codice 
-        Dim octx As String = Fwstrconn
-        Dim o As SqlConnection
-        o = New SqlConnection(octx)
+        Dim conn As SqlConnection
+        conn = New SqlConnection(Fwstrconn)
 
         Dim sql As String = ""
         Dim codice As Long = 0
@@ -255,8 +249,8 @@ Module FenSql
         End Select
 
         Try
-            o.Open()
-            Dim cmd = New SqlCommand(sql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(sql, conn)
             ' A parameter whose value is Nothing is not sent, and the command then fails. A
             ' missing key is therefore searched as an empty string.
             cmd.Parameters.AddWithValue("@chiave", If(chiave, ""))
@@ -268,7 +262,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
             ' 0 means no match. When several rows match, the serial of the last row read is
             ' returned.
             Return codice
@@ -285,9 +279,8 @@ Module FenSql
     ''' </summary>
     Public Function FWAssegnaSedeAutomatico(Anacodice As String) As String
         '    Query su database per ritornare il codice 
-        Dim octx As String = Fwstrconn
-        Dim o As SqlConnection
-        o = New SqlConnection(octx)
+        Dim conn As SqlConnection
+        conn = New SqlConnection(Fwstrconn)
         Dim sql As String = ""
         Dim desc As String = ""
         Dim AppoLng As Long = 0
@@ -299,8 +292,8 @@ Module FenSql
         sql = "select codice from AnagrafeSedi where codice like @codice order by len(codice), codice"
 
         Try
-            o.Open()
-            Dim cmd As New SqlCommand(sql, o)
+            conn.Open()
+            Dim cmd As New SqlCommand(sql, conn)
             cmd.Parameters.AddWithValue("@codice", Anacodice & "%")
             Dim sqlreader As SqlDataReader
             sqlreader = cmd.ExecuteReader()
@@ -310,7 +303,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
 
             If desc <> "" Then
                 ' InStr counts from 1 and Substring counts from 0, so Substring(Pos) starts just
@@ -337,7 +330,7 @@ Module FenSql
     ''' </summary>
     Public Function FWScriviAnagrafeSede(oggetto As Long, coddest As String, ragsoc As String, email As String, indir As String, cap As String, local As String, provin As String, telef1 As String, telef2 As String, docAmmin As Integer, desmerci As Integer, FlagEmailFatturazione As Integer, stato As Integer)
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -366,12 +359,12 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
-            Return Foo
+            esito = True
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message)
-            Foo = False
-            Return Foo
+            esito = False
+            Return esito
         Finally
             Sqlconn.Close()
         End Try
@@ -404,13 +397,12 @@ Module FenSql
         strsql = "select serial from AnagrafeSedi where Oggetto=@oggetto and indir=@indir"
 
         Try
-            Dim octx As String = Fwstrconn
-            Dim o As SqlConnection
+            Dim conn As SqlConnection
 
-            o = New SqlConnection(Fwstrconn)
+            conn = New SqlConnection(Fwstrconn)
 
-            o.Open()
-            Dim cmd = New SqlCommand(strsql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(strsql, conn)
             cmd.Parameters.AddWithValue("@oggetto", oggetto)
             cmd.Parameters.AddWithValue("@indir", indir)
             Dim sqlreader As SqlDataReader
@@ -424,7 +416,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
 
             Return risposta
         Catch ex As Exception
@@ -452,7 +444,7 @@ Module FenSql
     ''' </summary>
     Public Function FWScriviAnagrafe(serial As Long, codice As String, ragsoc As String, ragsocagg As String, indir As String, cap As String, local As String, provin As String, email As String, telef1 As String, telef2 As String, fax As String, pariva As String, codfis As String, stato As Integer, tipocliente As Long) As Boolean
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -482,12 +474,12 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
-            Return Foo
+            esito = True
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message)
-            Foo = False
-            Return Foo
+            esito = False
+            Return esito
         Finally
             Sqlconn.Close()
         End Try
@@ -501,7 +493,7 @@ Module FenSql
         Dim scriviDestMerce As String
         Dim scriviDestmerceValue As String
 
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -565,12 +557,12 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
-            Return Foo
+            esito = True
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message & " in scriviTestaOrdine ")
-            Foo = False
-            Return Foo
+            esito = False
+            Return esito
         Finally
             Sqlconn.Close()
         End Try
@@ -582,7 +574,7 @@ Module FenSql
     Public Function FwScriviRigheOrdine(OrdineImpegno As Long, Tipodocumento As Long, TipoRiga As Integer, Articolo As Long, UniMis As Long, Quantita As Single, quantitaBase As Single, QuantitaEvasa As Single, ValoreUni As Single, ValutaValoreUni As Single, ValoreUniImponibile As Single, ValutaValoreUniImponibile As Single, ValoreUniImponibileQtaBase As Single, Ivato As Integer, DataReg As String, Magazzino As Integer, Listino As Single, DataEvasione As String, Preventivo As Integer, Sostituibile As Integer, ValutaTotaleRiga As Single, Totaleriga As Single, ValutaImponibile As Single, Imponibile As Single, Omaggio As Integer, ContropMag As Integer, CodiceIVA As Integer, Ordinamento As Integer) As Long
         Dim OrdiniImpegniRighe As String = "OrdiniImpegniRigheLink"
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -630,12 +622,12 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
-            Return Foo
+            esito = True
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message & " in scrivirigheOrdine ")
-            Foo = False
-            Return Foo
+            esito = False
+            Return esito
         Finally
             Sqlconn.Close()
         End Try
@@ -646,7 +638,7 @@ Module FenSql
     Public Function FWScriviNoteOrdine(ordineimpegno As Long, condizione As String) As Boolean
         Dim OrdiniImpegniNote As String = "OrdiniImpegniNote"
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -662,12 +654,12 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
-            Return Foo
+            esito = True
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message & " in scrivirigheOrdine ")
-            Foo = False
-            Return Foo
+            esito = False
+            Return esito
         Finally
             Sqlconn.Close()
         End Try
@@ -678,7 +670,7 @@ Module FenSql
     ''' </summary>
     Public Function FWScriviAnagrafeACQ(Anagrafe As Long) As Boolean
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -695,9 +687,9 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
+            esito = True
             Sqlconn.Close()
-            Return Foo
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message)
         End Try
@@ -710,7 +702,7 @@ Module FenSql
     ''' </summary>
     Public Function FWScriviAnagrafeVEN(Anagrafe As Long, pagamento As Integer, VenCodivaEs As Long) As Boolean
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Dim clausolaVenCodIvaEs As String = ""
         Dim clausolaVenCodIvaEsValori As String = ""
         Sqlconn.ConnectionString = Fwstrconn
@@ -758,9 +750,9 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
+            esito = True
             Sqlconn.Close()
-            Return Foo
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message)
         End Try
@@ -773,9 +765,8 @@ Module FenSql
     ''' </summary>
     Public Function FWAssegnaAnagrafeAutomatico() As String
         '    Query su database per ritornare il codice 
-        Dim octx As String = Fwstrconn
-        Dim o As SqlConnection
-        o = New SqlConnection(octx)
+        Dim conn As SqlConnection
+        conn = New SqlConnection(Fwstrconn)
 
         Dim risposta As String = ""
         Dim sql As String = ""
@@ -788,8 +779,8 @@ Module FenSql
         sql = "SELECT top 1 serial ,codice FROM  ANAGRAFE where codice<'999999' order by serial desc"
 
         Try
-            o.Open()
-            Dim cmd = New SqlCommand(sql, o)
+            conn.Open()
+            Dim cmd = New SqlCommand(sql, conn)
             Dim sqlreader As SqlDataReader
             sqlreader = cmd.ExecuteReader()
             If sqlreader.HasRows Then
@@ -798,7 +789,7 @@ Module FenSql
                 End While
             End If
             sqlreader.Close()
-            o.Close()
+            conn.Close()
 
             If Ultimocodice <> "" Then
                 codice = Ultimocodice
@@ -827,7 +818,7 @@ Module FenSql
     Public Function FwScriviRiepilogoOrdine(OrdineImpegno As Long, omaggio As Long, codiceiva As Long, aliquotaiva As Single, MerceNetto As Single, merceNettoscontato As Single, valutamercenetto As Single, rigaimponibile As Single, rigaImposta As Single, valutarigaimponibile As Single, valutaRigaImposta As Single, ordinamento As Integer) As Boolean
         Dim OrdiniImpegniRiepilogo As String = "OrdiniImpegniRiepilogo"
         Dim Sqlconn As New SqlConnection
-        Dim Foo As Boolean = False
+        Dim esito As Boolean = False
         Sqlconn.ConnectionString = Fwstrconn
 
         Dim Sqlcomm As New SqlCommand
@@ -854,12 +845,12 @@ Module FenSql
             End With
             Sqlconn.Open()
             Sqlcomm.ExecuteNonQuery()
-            Foo = True
-            Return Foo
+            esito = True
+            Return esito
         Catch excpt As SqlException
             MsgBox(excpt.Message & " in scriviOrdine_riepilogo ")
-            Foo = False
-            Return Foo
+            esito = False
+            Return esito
         Finally
             Sqlconn.Close()
         End Try

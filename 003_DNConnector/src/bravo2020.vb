@@ -746,7 +746,6 @@ Module bravo2020
         strsql = "select IdERP from BDE_15_CustSupp where IdERP=@codice"
 
         Try
-            Dim CnnStr As String = Fwstrconn
             Dim connection As New SqlConnection(Fwstrconn)
             Dim codeout As String = ""
             connection.Open()
@@ -787,7 +786,6 @@ Module bravo2020
         strsql = "select IdERP from BDE_10_Items where IdERP=@codice"
 
         Try
-            Dim CnnStr As String = Fwstrconn
             Dim connection As New SqlConnection(Fwstrconn)
             Dim codeout As String = ""
             connection.Open()
@@ -827,7 +825,6 @@ Module bravo2020
         strsql = "select CODCLI, CODART from Clienti_Articoli where CODCLI=@codcli and CODART=@Codart"
 
         Try
-            Dim CnnStr As String = Fwstrconn
             Dim connection As New SqlConnection(Fwstrconn)
             Dim codeout As String = ""
             connection.Open()
@@ -870,7 +867,6 @@ Module bravo2020
         strsql = "select IdERP from " & NomeTabella & " where IdERP=@codice"
 
         Try
-            Dim CnnStr As String = Fwstrconn
             Dim connection As New SqlConnection(Fwstrconn)
             Dim codeout As String = ""
             connection.Open()
@@ -909,7 +905,6 @@ Module bravo2020
         strsql = "select Codice from Operatori where Codice=@codice"
 
         Try
-            Dim CnnStr As String = Fwstrconn
             Dim connection As New SqlConnection(Fwstrconn)
             Dim codeout As String = ""
             connection.Open()
