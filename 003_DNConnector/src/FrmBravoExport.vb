@@ -56,7 +56,7 @@ Public Class FrmBravoExport
         Dim flagecr As Boolean = False
         Dim MacroCategory As String = Default_MacroCategory
         Dim IdCodiceFiscaleAzienda As String = ""
-        Dim IdERPSupplierNumber As Long = "0"
+        Dim IdERPSupplierNumber As Long = 0
         Dim SupplierName As Boolean = False
         Dim Uphs As Integer = 0
         Dim StdPrice As Single = 0
@@ -64,8 +64,8 @@ Public Class FrmBravoExport
         Dim SupplierRef As String = ""
         Dim Active As Boolean = False
         Dim PriceIncludingTax As Boolean = False
-        Dim TaxRate As Single = "0"
-        Dim UseLotMultipleQty As Boolean = "0"
+        Dim TaxRate As Single = 0
+        Dim UseLotMultipleQty As Boolean = False
         Dim LotMultipleQty As Single = 0
         Dim QtyDecimals As Long = 0
         Dim PriceDecimals As Long = 0
@@ -158,17 +158,17 @@ Public Class FrmBravoExport
 
             'End Aggiunta
 
-            Uphs = 4S
-            QtyDecimals = 4S
+            Uphs = 4
+            QtyDecimals = 4
             flagecr = False
             ' Only items whose RagSta is LO get flagecr.
             If Reparto = "LO" Then flagecr = True
             SupplierName = True
 
             If Articolodisattivato = True Then
-                active = -1S
+                Active = True
             Else
-                active = 0
+                Active = False
             End If
 
             Dim c_idcodjuniore As Integer = 0
@@ -217,13 +217,13 @@ Public Class FrmBravoExport
         Dim rs1 As DataTable
         Dim sql1, sql2, sql3, sql4, sql, codart, desart, num_conf, num_fasi, um_princ, Reparto As String
         Dim desagg3, dismessa, C_Matric, C_peso As String
-        Dim c_CodeClo, c_ITMCLDes, c_itmclEan, C_CodiceEAN, CodiceDisegno As String
+        Dim c_CodeClo, c_itmcldes, c_itmclEan, C_CodiceEAN, CodiceDisegno As String
         Dim numconf, Terzista, soggett As Integer
         Dim c_CodeArt As String
         Dim flagecr As Boolean = False
         Dim MacroCategory As String = Default_MacroCategory
         Dim IdCodiceFiscaleAzienda As String = ""
-        Dim IdERPSupplierNumber As Long = "0"
+        Dim IdERPSupplierNumber As Long = 0
         Dim SupplierName As Boolean = False
         Dim Uphs As Integer = 0
         Dim StdPrice As Single = 0
@@ -231,8 +231,8 @@ Public Class FrmBravoExport
         Dim SupplierRef As String = ""
         Dim Active As Boolean = False
         Dim PriceIncludingTax As Boolean = False
-        Dim TaxRate As Single = "0"
-        Dim UseLotMultipleQty As Boolean = "0"
+        Dim TaxRate As Single = 0
+        Dim UseLotMultipleQty As Boolean = False
         Dim LotMultipleQty As Single = 0
         Dim QtyDecimals As Long = 0
         Dim PriceDecimals As Long = 0
@@ -845,7 +845,7 @@ Public Class FrmBravoExport
     End Sub
 
     Private Sub FrmBravoExport_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Me.Text = "Bravo Export Versione " + Versione.ToString
+        Me.Text = "Bravo Export Versione " + Versione
         ' This date becomes DataLimite for both order exports, so orders dated up to today are
         ' transferred.
         lblDATASYS.Text = Date.Now.ToShortDateString

@@ -106,7 +106,7 @@ Public Class FrmMaga_Export
             FileCSVTXT.WriteLine(riga)
 
         Catch ex As Exception
-            MsgBox("Errore " & ex.Message.ToString & " in " & ex.StackTrace.ToString)
+            MsgBox("Errore " & ex.Message & " in " & ex.StackTrace)
             ' A value of -1 marks a failed export. expARt reads it back from lblartnum and then
             ' skips the upload.
             recordLetti = -1
@@ -127,8 +127,6 @@ Public Class FrmMaga_Export
     Private Sub expARt()
         Dim fileArTXT As String = "c:\dream2000\export\articoli.csv"
         Dim fileBarTXT As String = "c:\dream2000\export\barcodes.csv"
-        Dim record1 As Integer = Val(lblartnum.Text)
-        Dim record2 As Integer = Val(lblartfnum.Text)
         EsportaArticoliCSV(fileArTXT, True)
         EsportaArtfornCSV(fileBarTXT, True)
         ' Both files must report more than zero records. An empty table or an error (-1) in either
@@ -145,7 +143,7 @@ Public Class FrmMaga_Export
 
     Private Sub EsportaArtfornCSV(filecsv As String, tuttigliArticoli As Boolean)
         Dim DTS As DataTable
-        Dim CodArtf, codFornitore, note As String
+        Dim CodArtf, codFornitore, codiceForn As String
         Dim righeFinale As String
         Dim paramselect As String = ""
         Dim selectArtFornitore As String = ""
@@ -165,21 +163,21 @@ Public Class FrmMaga_Export
                 ' These are read by position: index 1 is [Codice per fornitore] and index 2 is
                 ' [Codice Forn]. Reordering the SELECT changes what is written.
                 codFornitore = dr(1).ToString
-                note = dr(2).ToString
+                codiceForn = dr(2).ToString
                 LBLARTFORN.Text = recordLetti.ToString & " / " & numArticoliFornitori.ToString
                 LBLARTFORN.Refresh()
                 PbarArtforn.Value = recordLetti
                 ' Rows with an empty code are skipped but still counted. The trailer count can
                 ' therefore exceed the number of data lines.
                 If CodArtf.Length > 0 And codFornitore.Length > 0 Then
-                    righeFinale = CodArtf & "|" & codFornitore & "|" & note & "|"
+                    righeFinale = CodArtf & "|" & codFornitore & "|" & codiceForn & "|"
                     FileCSVTXT.WriteLine(righeFinale)
                 End If
             Next
             righeFinale = "[FINE!]" & "|" & recordLetti.ToString & "|" & Format(Now, "dd/MM/yyyy HH:mm")
             FileCSVTXT.WriteLine(righeFinale)
         Catch ex As Exception
-            MsgBox("Errore " & ex.Message.ToString & " in " & ex.StackTrace.ToString)
+            MsgBox("Errore " & ex.Message & " in " & ex.StackTrace)
             recordLetti = -1
         Finally
             FileCSVTXT.Close()

@@ -1033,13 +1033,13 @@ UscitaImmediata:
                     If IsDBNull(myrecord.Item("TIPOINCASSO")) = False Then
                         TIPOINCASSO = CStr(myrecord.Item("TIPOINCASSO"))
                     Else
-                        TIPOINCASSO = CStr(0)
+                        TIPOINCASSO = "0"
                     End If
 
                     If IsDBNull(myrecord.Item("INCASSO")) = False Then
                         INCASSO = CStr(myrecord.Item("INCASSO"))
                     Else
-                        INCASSO = CStr(0)
+                        INCASSO = "0"
                     End If
 
                     If IsDBNull(myrecord.Item("IDORDLAV")) = False Then
@@ -1615,7 +1615,7 @@ UscitaImmediata:
             If codicedaritornare = codice Then vero = True : GoTo UscitaImmediata
 
         Catch ex As Exception
-            MsgBox("Errore " & ex.ToString & " in " & ex.StackTrace.ToString)
+            MsgBox("Errore " & ex.ToString & " in " & ex.StackTrace)
             Return False
         End Try
 UscitaImmediata:
@@ -1720,7 +1720,7 @@ UscitaImmediata:
             End If
         Catch ex As Exception
             bloccailloop = True
-            MsgBox("Errore! " & ex.Message.ToString & " in " & ex.Source.ToString)
+            MsgBox("Errore! " & ex.Message & " in " & ex.Source)
         End Try
 
         If Not bloccailloop Then
@@ -1808,7 +1808,6 @@ UscitaImmediata:
         Dim mylista As New List(Of partite)
         Dim mydatatable As New DataTable
 
-        Dim strsql2 As String = ""
         Dim sourceconnstring As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & NomeDb & "; Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
         Try
 
@@ -1816,8 +1815,7 @@ UscitaImmediata:
             Using sourceconn As New OleDb.OleDbConnection(sourceconnstring)
                 sourceconn.Open()
 
-                strsql2 = Strsql
-                Using myadapter As New OleDb.OleDbDataAdapter(strsql2, sourceconn)
+                Using myadapter As New OleDb.OleDbDataAdapter(Strsql, sourceconn)
                     myadapter.Fill(mydatatable)
                 End Using
 

@@ -15,11 +15,8 @@ Public Class frmStart
     End Sub
 
     Private Sub frmStart_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim temp As String = " "
         Dim chiave As String = ""
         Dim k As Integer = 0
-
-        Dim dir = Command()
 
         Dim comando = Command()
         LBLCOMANDO.Text = comando
