@@ -48,15 +48,15 @@ Public Class DreamWeb
         Dim UnMis As String
         Dim Marca As String
         Dim Id_Codart As Long
-        Dim Errore As Boolean = True
+        Dim flgAttivoWeb As Boolean = True
         'LEGGE CODICE ARTICOLI DA DREAM
 
         Dim MioDataTable As DataTable
-        Dim nometabella As String = lbldatabaseDream.Text
+        Dim nomedb As String = lbldatabaseDream.Text
 
         ' The string comparison codart > '0' drops empty codes, and deactivated articles are left
         ' out.
-        MioDataTable = LeggiTabellaAccess(nometabella, "Select * from articoli where codart > '0' And Flg_Disattivato=False  order by codart")
+        MioDataTable = LeggiTabellaAccess(nomedb, "Select * from articoli where codart > '0' And Flg_Disattivato=False  order by codart")
         For Each MioDataRow As DataRow In MioDataTable.Rows
             Codart = MioDataRow("codart").ToString
             desart = MioDataRow("desart").ToString
@@ -150,7 +150,7 @@ Public Class DreamWeb
 
             ' A failed row only raises a modal message and the loop then goes on, so one box
             ' appears for each failing article.
-            If SelnoTo.FWScriviArticolo(StringaConnessione, "I", Codart, desart, UnMis, ALiva, cat_merce, codean, ragsta, note, Marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimocosto, ageart, ageart, ageart, Errore, Id_Codart, If(IsDBNull(MioDataRow("pezcon")), 0, MioDataRow("pezcon")), If(IsDBNull(MioDataRow("pezban")), 0, MioDataRow("pezban"))) = False Then
+            If SelnoTo.FWScriviArticolo(StringaConnessione, "I", Codart, desart, UnMis, ALiva, cat_merce, codean, ragsta, note, Marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimocosto, ageart, ageart, ageart, flgAttivoWeb, Id_Codart, If(IsDBNull(MioDataRow("pezcon")), 0, MioDataRow("pezcon")), If(IsDBNull(MioDataRow("pezban")), 0, MioDataRow("pezban"))) = False Then
 
                 MsgBox("Errore Scrivendo = " & Codart)
 
@@ -170,25 +170,25 @@ Public Class DreamWeb
         'LEGGE CODICE ARTICOLI DA DREAM
 
         Dim MioDataTable As DataTable
-        Dim nometabella As String = lbldatabaseDream.Text
+        Dim nomedb As String = lbldatabaseDream.Text
         Dim Immagine1 As String = ""
-        Dim cod_art_immagazzino As String = ""
-        Dim RiportoImmagine As String
-        Dim connessione As String = "https://foto.example/fotoselnoto/"
+        Dim codartNormalizzato As String = ""
+        Dim path As String
+        Dim wr_directory As String = "https://foto.example/fotoselnoto/"
 
-        MioDataTable = LeggiTabellaAccess(nometabella, "Select codart, desart from articoli where codart > '0' And Flg_Disattivato=False order by codart")
+        MioDataTable = LeggiTabellaAccess(nomedb, "Select codart, desart from articoli where codart > '0' And Flg_Disattivato=False order by codart")
         For Each MioDataRow As DataRow In MioDataTable.Rows
             Codart = MioDataRow("codart").ToString
             desimmagine = "Foto Articolo : " & Codart
             ' The image file name is built from the normalized code, e.g. "ab-1" gives "AB_1.jpg"
             ' appended to the base address.
-            cod_art_immagazzino = Normalizzacaratteri(Codart.ToUpper)
-            RiportoImmagine = connessione & cod_art_immagazzino & ".jpg"
+            codartNormalizzato = Normalizzacaratteri(Codart.ToUpper)
+            path = wr_directory & codartNormalizzato & ".jpg"
             lblcodart.Text = Codart
             lblcodart.Refresh()
 
 
-            If SelnoTo.FWScriviArticolo_Immagini(StringaConnessione, "I", Codart, desimmagine, RiportoImmagine) = False Then
+            If SelnoTo.FWScriviArticolo_Immagini(StringaConnessione, "I", Codart, desimmagine, path) = False Then
 
                 MsgBox("Errore Scrivendo Immagine = " & Codart)
 
@@ -205,7 +205,7 @@ Public Class DreamWeb
     ''' code gives "".
     ''' </summary>
     Private Function Normalizzacaratteri(ByVal codart As String) As String
-        normalizzacaratteri = ""
+        Normalizzacaratteri = ""
         Dim mychar As String
         Dim lunghezza As Integer = codart.Length
         Dim riporto As String = ""

@@ -24,7 +24,7 @@ Public Class FrmDreamWEB_Ricevi
         RiceviArtforn("c:\dream2000\DRWEB_artforn.csv", PbarArtforn)
         ' ExportaMOMA reads the deposit from lbldep.Text, so it has to be set before the export
         ' call further down.
-        lbldep.Text = drdeposito.ToString
+        lbldep.Text = drdeposito
         ' Keeps the first 10 characters. A DataLimite shorter than that throws
         ' ArgumentOutOfRangeException.
         dataL = DataLimite.Substring(0, 10)
@@ -50,15 +50,15 @@ Public Class FrmDreamWEB_Ricevi
         ' With TuttiiMovimenti True every movement of the deposit is covered.
         If Not TuttiiMovimenti Then compdata = " And  Datreg>='" & DataUs & "'"
         If Len(lbldep.Text) = 2 Then
-            Dim ImmagazzinamentoCarico As Boolean = False
+            Dim isDepositoSecondario As Boolean = False
             ' True for every deposit other than "01". From the click handler it is always True,
             ' because the caller already excludes "01".
-            If lbldep.Text <> "01" Then ImmagazzinamentoCarico = True
+            If lbldep.Text <> "01" Then isDepositoSecondario = True
             ' Movements this deposit created are removed for the chosen date range before
             ' DreamWEB_ImportaMovmag is called. The End after the import exits the application
             ' straight away.
             If Not FWEseguiQuerySql(dichiarazioni.Fwstrconn, "Delete from Movmag where depcreazione='" & lbldep.Text & "'" & compdata) Then
-                DreamWEB_ImportaMovmag(dichiarazioni.Fwstrconn, False, lbldatabaseDream.Text, datal, lbldep.Text, ImmagazzinamentoCarico)
+                DreamWEB_ImportaMovmag(dichiarazioni.Fwstrconn, False, lbldatabaseDream.Text, datal, lbldep.Text, isDepositoSecondario)
                 End
             End If
         Else
@@ -106,7 +106,7 @@ Public Class FrmDreamWEB_Ricevi
             MsgBox("Deposito non indicati per l'accesso a DRWEB di " & lbldatabaseDream.Text, MsgBoxStyle.Information, "Attenzione!")
             End
         End If
-        lbldep.Text = drdeposito.ToString
+        lbldep.Text = drdeposito
 
         ' Every download reads this connection string, so it must be set before the Importa button
         ' is used.
@@ -278,7 +278,7 @@ Public Class FrmDreamWEB_Ricevi
         Dim RifADR As String
         Dim Id_Codart As Long
         Dim DataInsVar As String
-        Dim hideShowcase As Boolean
+        Dim flgAttivoWeb As Boolean
         Dim Disattivato As Boolean = False
         Dim wSQL As String = "Select  codart,desart, codean, unmis, aliva, catmerce, ragsta, note, marca, prezzo1,  prezzo2,  prezzo3,  prezzo4,  prezzo5,  prezzo6,  prezzo7,  prezzo8,  prezzo9 ,  RifADR, Id_CODART, Flg_AttivoWEB , Flg_Disattivato, DATAINSVAR, ultimocosto, dataultcar, fornitore from ARTICOLI where desart > '0'  order by codart"
         Dim totEstratto As Long = 0
@@ -331,9 +331,9 @@ Public Class FrmDreamWEB_Ricevi
                     Id_Codart = row.Item("Id_Codart")
                     If Not IsDBNull(row.Item("Flg_AttivoWEB")) Then
                         ' A NULL Flg_AttivoWEB or Flg_Disattivato is treated as False.
-                        hideShowcase = row.Item("Flg_AttivoWEB")
+                        flgAttivoWeb = row.Item("Flg_AttivoWEB")
                     Else
-                        hideShowcase = False
+                        flgAttivoWeb = False
                     End If
 
                     If Not IsDBNull(row.Item("Flg_Disattivato")) Then
@@ -354,7 +354,7 @@ Public Class FrmDreamWEB_Ricevi
                     End If
                     ' A failed article write is reported, as the tables' writes are, and the
                     ' next article follows.
-                    If Not Access_ScriviArticolo(connAcc, WAzione, codart, desart, unmis, aliva, catmerce, codean, ragsta, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, If(IsDBNull(row.Item("ultimocosto")), 0, row.Item("ultimocosto")), row.Item("dataultcar").ToString, DataInsVar, row.Item("fornitore").ToString, hideShowcase, Disattivato) Then
+                    If Not Access_ScriviArticolo(connAcc, WAzione, codart, desart, unmis, aliva, catmerce, codean, ragsta, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, If(IsDBNull(row.Item("ultimocosto")), 0, row.Item("ultimocosto")), row.Item("dataultcar").ToString, DataInsVar, row.Item("fornitore").ToString, flgAttivoWeb, Disattivato) Then
                         MsgBox("errore scrivendo " + codart)
                     End If
 

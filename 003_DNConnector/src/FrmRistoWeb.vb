@@ -30,11 +30,11 @@ Public Class FrmRistoWeb
         End If
 
         LeggiCredenzialiDRWEB(lbldatabaseDream.Text)
-        ' Or evaluates all four tests, so each of drUser, dRPwd, drdeposito and drSQLdbName must
+        ' Or evaluates all four tests, so each of druser, drpwd, drdeposito and drsqldbname must
         ' already hold a string here, even an empty one. The rule is: user and password not empty,
         ' deposit code exactly 2 characters, SQL database name at least 3 characters; anything
         ' else ends the program.
-        If drUser.Length = 0 Or dRPwd.Length = 0 Or drdeposito.Length <> 2 Or drSQLdbName.Length < 3 Then
+        If druser.Length = 0 Or drpwd.Length = 0 Or drdeposito.Length <> 2 Or drsqldbname.Length < 3 Then
 
             MsgBox("Nome utente o password o nomedbsql o  deposito origine non indicati per l'accesso a DRWEB di " & lbldatabaseDream.Text, MsgBoxStyle.Information, "Attenzione!")
             End
@@ -43,9 +43,9 @@ Public Class FrmRistoWeb
 
         Me.Refresh()
         ' Built only after the check above, so name, user and password are all non-empty.
-        Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=" & drSQLdbName & "; User Id=" & drUser & "; Password=" & dRPwd & ";"
-        lbldep.Text = drdeposito.ToString
-        Label3.Text = drSQLdbName.ToString
+        Fwstrconn = "Data Source=" & SqlServer & "; Initial Catalog=" & drsqldbname & "; User Id=" & druser & "; Password=" & drpwd & ";"
+        lbldep.Text = drdeposito
+        Label3.Text = drsqldbname
         Me.Cursor = Cursors.WaitCursor
         Module1.VerificaConnessioneServer(Fwstrconn)
         LeggiParametriDream(lbldatabaseDream.Text)
@@ -79,7 +79,7 @@ Public Class FrmRistoWeb
 
         'Apertura tabella articoli
         Dim nRecord As Long, TotRecord As Long
-        Dim codart As String, desart As String, unmis As String, aliva As String, catmerce As String, codean As String, collage As String
+        Dim codart As String, desart As String, unmis As String, aliva As String, catmerce As String, codean As String, ragsta As String
         Dim marca As String, note As String
         Dim prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimoCosto As Single
         Dim IdArticolo As Long
@@ -120,7 +120,7 @@ Public Class FrmRistoWeb
                 aliva = rwart("aliva").ToString
                 catmerce = rwart("catmerce").ToString
                 codean = rwart("codean").ToString
-                collage = rwart("ragsta").ToString
+                ragsta = rwart("ragsta").ToString
                 note = rwart("note").ToString
                 If IsDBNull(rwart("marca")) = True Then
                     marca = ""
@@ -128,9 +128,9 @@ Public Class FrmRistoWeb
                     marca = rwart("marca").ToString
                 End If
                 If IsDBNull(rwart("ragsta")) = True Then
-                    collage = ""
+                    ragsta = ""
                 Else
-                    collage = rwart("ragsta").ToString
+                    ragsta = rwart("ragsta").ToString
                 End If
                 ' Null numeric columns become 0 so they can be assigned to the numeric variables.
                 If rwart("Id_Codart") Is System.DBNull.Value Then
@@ -231,14 +231,14 @@ Public Class FrmRistoWeb
                 End If
                 ' A failed write only shows a message and the loop goes on with the next article.
                 ' An exception instead stops every remaining row.
-                If Not DreamWeb_ScriviArticolo(sqlConnection, opzione, codart, desart, unmis, aliva, catmerce, codean, collage, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimoCosto, rwart("dataultcar").ToString, DATAINSVAR, rwart("codultf").ToString, ArticoloAttivo, articoloDisattivato, IdArticolo) Then
+                If Not DreamWeb_ScriviArticolo(sqlConnection, opzione, codart, desart, unmis, aliva, catmerce, codean, ragsta, note, marca, prezzo1, prezzo2, prezzo3, prezzo4, prezzo5, prezzo6, prezzo7, prezzo8, prezzo9, ultimoCosto, rwart("dataultcar").ToString, DATAINSVAR, rwart("codultf").ToString, ArticoloAttivo, articoloDisattivato, IdArticolo) Then
                     MsgBox("Errore Scrivendo = " & codart)
                 End If
             Next
             ' The connection is released both after the loop and in the error path.
             sqlConnection.Dispose()
         Catch ex As Exception
-            MsgBox("Errore " & ex.Message.ToString & " in " & ex.StackTrace.ToString)
+            MsgBox("Errore " & ex.Message & " in " & ex.StackTrace)
 
             sqlConnection.Dispose()
         End Try
@@ -285,32 +285,32 @@ Public Class FrmRistoWeb
         ind1 = ""
         ind2 = ""
         ind3 = ""
-        Dim Descrizione As String = "Select codice,descrizione  from " & nometabella & " where descrizione > '0'  order by descrizione"
+        Dim strsql As String = "Select codice,descrizione  from " & nometabella & " where descrizione > '0'  order by descrizione"
         If nometabellasql = "" Then nometabellasql = nometabella
         If nometabella = "[MARCHE]" Then
-            Descrizione = "Select codice,descrizione  from MULTICODICI where Gruppo='MAR' and descrizione > '0'  order by descrizione"
+            strsql = "Select codice,descrizione  from MULTICODICI where Gruppo='MAR' and descrizione > '0'  order by descrizione"
 
         End If
         If nometabella = "[SALE]" Then
-            Descrizione = "Select codice,descrizione  from MULTICODICI where Gruppo='SAL' and descrizione > '0'  order by descrizione"
+            strsql = "Select codice,descrizione  from MULTICODICI where Gruppo='SAL' and descrizione > '0'  order by descrizione"
 
         End If
         If nometabella = "TAVOLI" Then
-            Descrizione = "Select codice,descrizione,sala  from MULTICODICI where Gruppo='TAV' and descrizione > '0'  order by descrizione"
+            strsql = "Select codice,descrizione,sala  from MULTICODICI where Gruppo='TAV' and descrizione > '0'  order by descrizione"
 
         End If
         If nometabella = "[DEPOSITI]" Then
-            Descrizione = "Select *  from DEPOSITI Where descrizione > '0'  order by descrizione"
+            strsql = "Select *  from DEPOSITI Where descrizione > '0'  order by descrizione"
 
         End If
         ' Only this test uppercases the name, which is why AggiornaCatmerce can pass
         ' "[Risto_Categ]". The other tests are exact and case-sensitive, and "TAVOLI" is matched
         ' without brackets.
         If nometabella.ToUpper = "[RISTO_CATEG]" Then
-            Descrizione = "Select *  from RISTO_CATEG Where Settore1=1  "
+            strsql = "Select *  from RISTO_CATEG Where Settore1=1  "
 
         End If
-        rstabusi = LeggiTabellaAccess(lbldatabaseDream.Text, Descrizione)
+        rstabusi = LeggiTabellaAccess(lbldatabaseDream.Text, strsql)
         'lettura tabusi start
         Dim TotRecord As Long
 
@@ -356,9 +356,9 @@ Public Class FrmRistoWeb
         Dim Opvalentrate, Opvaluscito, Opultprezzo, Opultcosto, Opdeposito1, Opdeposito2, Opdeposito3, TipoSoggetto, OpQtainiz, OpValInizi, CAUMOV2 As String
         Dim DESCREXT As String
 
-        Dim Descrizione As String = "Select *  from " & nometabella & " where descrizione > '0'  order by descrizione"
+        Dim strsql As String = "Select *  from " & nometabella & " where descrizione > '0'  order by descrizione"
         If nometabellasql = "" Then nometabellasql = nometabella
-        rstabusi = LeggiTabellaAccess(lbldatabaseDream.Text, Descrizione)
+        rstabusi = LeggiTabellaAccess(lbldatabaseDream.Text, strsql)
         'lettura tabusi start
         Dim TotRecord As Long
 
@@ -427,7 +427,7 @@ Public Class FrmRistoWeb
     Private Sub AggiornaCatmerce()
         'aggiornacatmerce
         FWEseguiQuerySql(Fwstrconn, "Delete from Catmerce")
-        ImportaTabellaCodDes("" & "[Risto_Categ]" & "", "Catmerce", lblcatmerce)
+        ImportaTabellaCodDes("[Risto_Categ]", "Catmerce", lblcatmerce)
 
     End Sub
     Private Sub AggiornaSale()

@@ -9,9 +9,9 @@ Public Class frmSmartdoc_lettura
         SMdoc_VistaLetture()
     End Sub
     Private Sub GeneraFile(Nomefile, chiave)
-        Dim codice, lotto, qta As String
+        Dim codice, desart, qta As String
         Dim righe_x As Integer
-        Dim FileNumber As StreamWriter
+        Dim streamWriter As StreamWriter
         Dim riga_file As String
 
         ' Rows.Count - 1 is the last row index because users cannot add rows. With an empty grid
@@ -20,18 +20,18 @@ Public Class frmSmartdoc_lettura
 
         If My.Computer.FileSystem.FileExists(Nomefile) Then My.Computer.FileSystem.DeleteFile(Nomefile)
 
-        FileNumber = File.CreateText(Nomefile)
+        streamWriter = File.CreateText(Nomefile)
 
         For k = 0 To righe_x
             codice = DbGrid2.Item(0, k).Value.ToString
-            lotto = DbGrid2.Item(1, k).Value.ToString
+            desart = DbGrid2.Item(1, k).Value.ToString
             qta = DbGrid2.Item(2, k).Value.ToString
             ' Each line is chiave|col0|col1|col2, in the order of the detail query: codart,
             ' desart, Qta.
-            riga_file = chiave + "|" + codice + "|" + lotto + "|" + qta
-            FileNumber.WriteLine(riga_file)
+            riga_file = chiave + "|" + codice + "|" + desart + "|" + qta
+            streamWriter.WriteLine(riga_file)
         Next
-        FileNumber.Close()
+        streamWriter.Close()
 
         End
     End Sub

@@ -187,8 +187,7 @@ Public Class frmSelnoto
 
         Dim email1 As String
         Dim appliId As String = ""
-        Dim paag_hm As String
-        Dim Phone_Hm As String = "0"
+        Dim codiceInPantawin As String = "0"
 
         userName = ""
         Password = ""
@@ -281,7 +280,7 @@ Public Class frmSelnoto
                 If disattivato = False Then
                     If FWScriviCliente(StringaConnessione, mastro, codice, ragsoc, denominazione, indirizzo, cap, citta, provincia,
                                    PartitaIva, codfisc, area, banca, Pagamento, Iva, Listino, Sconto1, Sconto2, fido, Telefono1,
-                                       Telefono2, Fax, Email, TipoSogg, Codage, Rifconto, disattivato, userName, Password, Phone_Hm, appliId) Then
+                                       Telefono2, Fax, Email, TipoSogg, Codage, Rifconto, disattivato, userName, Password, codiceInPantawin, appliId) Then
                     Else
                     End If
                 ElseIf disattivato = True Then
@@ -709,9 +708,9 @@ Public Class frmSelnoto
         ' Agents are sent only from this button, never in AUTO.
         If dichiarazioni.selnoto_paraaz = "AMARETTI" Then
             Dim appId As String = dichiarazioni.Amaretti_ApplicationID
-            Dim Fwvar As String = String.Format("Update Agenti set ApplicationID='{0}'", appId)
+            Dim strsql As String = String.Format("Update Agenti set ApplicationID='{0}'", appId)
 
-            Call FWEseguiQuerySql(dichiarazioni.Fwstrconn, Fwvar)
+            Call FWEseguiQuerySql(dichiarazioni.Fwstrconn, strsql)
         End If
 
 
@@ -847,8 +846,8 @@ Public Class frmSelnoto
         LeggiPartite = True
         ' The shared flag may already hold the errors of the articles sent before: they are set
         ' aside, so that only this function's errors make it return False.
-        Dim erroriPrima As Boolean = Dichiarazioni.Verificatierrori
-        Dichiarazioni.Verificatierrori = False
+        Dim erroriPrima As Boolean = dichiarazioni.Verificatierrori
+        dichiarazioni.Verificatierrori = False
 
 
         ' One row per item, keyed by year, progressive number and account. Saldo is debit minus
@@ -867,7 +866,6 @@ Public Class frmSelnoto
         Dim datreg As Object
         Dim numdoc1 As Object
         Dim desriga As Object
-        Dim framQui As String = ""
 
         listAna = SelnoTo.GetPartiteList(lbldatabasedream.Text, sqlstring)
         Dim i As Integer = 0
@@ -881,7 +879,7 @@ Public Class frmSelnoto
                 ' The position passed is i+1 of numeropartite, where i counts only the successful
                 ' writes so far.
                 If FWScriviPartite(StringaConnessione, "I", partita, i + 1, numeropartite) = False Then
-                    Dichiarazioni.Verificatierrori = True
+                    dichiarazioni.Verificatierrori = True
                 Else
                     i = i + 1
                 End If
@@ -901,7 +899,7 @@ Public Class frmSelnoto
                 parti.descrizione = "Scittura " & DataSys & " ore: " & parti.numdoc
                 If FWScriviPartite(StringaConnessione, "I", parti, i, numeropartite) = False Then
                     Call LogWrite(dichiarazioni.Nomefilelog, Format(Now, "HH:mm:ss") & " Errore ! Scrivo partita XXXXXXX ")
-                    Dichiarazioni.Verificatierrori = True
+                    dichiarazioni.Verificatierrori = True
 
                 Else
                     Call LogWrite(dichiarazioni.Nomefilelog, Format(Now, "HH:mm:ss") & " Scrivo partita XXXXXXX ")
@@ -910,10 +908,10 @@ Public Class frmSelnoto
                 LeggiPartite = False
             End If
 
-            If Dichiarazioni.Verificatierrori = True Then
+            If dichiarazioni.Verificatierrori = True Then
                 LeggiPartite = False
             End If
-            Dichiarazioni.Verificatierrori = Dichiarazioni.Verificatierrori Or erroriPrima
+            dichiarazioni.Verificatierrori = dichiarazioni.Verificatierrori Or erroriPrima
 
 
         End Using
@@ -948,7 +946,6 @@ Public Class frmSelnoto
         Dim datreg As Object
         Dim numdoc1 As Object
         Dim desriga As Object
-        Dim framQui As String = ""
 
         listAna = SelnoTo.GetPartiteList(lbldatabasedream.Text, sqlstring)
         Dim i As Integer = 0
